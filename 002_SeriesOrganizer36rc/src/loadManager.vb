@@ -126,7 +126,7 @@ Public Class loadManager
         Dim i As Integer = 0
         Dim directories As String() = Directory.GetDirectories(Application.StartupPath & "\data\series\")
 
-        For Each dir In directories
+        For Each dir As String In directories
 
             i += 1
             ' Progress is the share of folders visited. For 3 of 4 folders, 3 / 4 * 100 = 75. VB's
@@ -1016,9 +1016,9 @@ Public Class loadManager
 
         ' Items are looked up by the Name values set above, so names and lookups must stay the
         ' same.
-        AddHandler frm_main.ms_tray.Items("trayMenu0").Click, AddressOf frm_main.trayMenu0_Click
-        AddHandler frm_main.ms_tray.Items("trayMenu1").Click, AddressOf frm_main.trayMenu1_Click
-        AddHandler frm_main.ms_tray.Items("trayMenu2").Click, AddressOf frm_main.trayMenu2_Click
+        AddHandler frm_main.ms_tray.Items("trayMenu0").Click, AddressOf My.Forms.frm_main.trayMenu0_Click
+        AddHandler frm_main.ms_tray.Items("trayMenu1").Click, AddressOf My.Forms.frm_main.trayMenu1_Click
+        AddHandler frm_main.ms_tray.Items("trayMenu2").Click, AddressOf My.Forms.frm_main.trayMenu2_Click
 
         frm_main.BackColor = Drawing.Color.FromArgb(loadManager.readLineTextFile(Application.StartupPath + "\data\soConfig.cfg", 9))
         frm_main.ForeColor = Drawing.Color.FromArgb(loadManager.readLineTextFile(Application.StartupPath + "\data\soConfig.cfg", 10))
