@@ -1,0 +1,137 @@
+Imports System.Net
+Imports System.Reflection
+Imports System.Threading
+
+''' <summary>
+''' Drives the program in-process the way a user does: one UI thread owns the default form
+''' instances, user input is raised through the controls' own On... methods, and a timer on that
+''' thread answers message boxes, input boxes and modal windows while they are open.
+''' </summary>
+Public Module Gui
+    Private uiThread As Thread
+    Private marshal As Control
+    Private ReadOnly handled As New HashSet(Of Form)
+    Private ReadOnly actions As New Dictionary(Of String, Action(Of Form))
+    Private failure As Exception
+    ''' <summary>Text of every message box shown since the last Reset, in order.</summary>
+    Public Messages As New List(Of String)
+    ''' <summary>Button the next message boxes are answered with.</summary>
+    Public Answer As DialogResult = DialogResult.OK
+
+    ''' <summary>The program's default form instances (they belong to the UI thread).</summary>
+    Friend ReadOnly Property Forms As SeriesOrganizer3._6rc.My.MyProject.MyForms
+        Get
+            Return SeriesOrganizer3._6rc.My.MyProject.Forms
+        End Get
+    End Property
+
+    ''' <summary>Runs the action on the UI thread and rethrows what failed there or in a handler.</summary>
+    Public Sub Run(action As Action)
+        If uiThread Is Nothing OrElse Not uiThread.IsAlive Then StartUi()
+        failure = Nothing
+        marshal.Invoke(New MethodInvoker(Sub()
+                                             Try
+                                                 action()
+                                             Catch ex As Exception
+                                                 If failure Is Nothing Then failure = ex
+                                             End Try
+                                         End Sub))
+        If failure IsNot Nothing Then Throw New Exception(failure.Message, failure)
+    End Sub
+
+    ''' <summary>Once a window with this name (or, unnamed, this title) shows, act on it.</summary>
+    Public Sub OnShow(key As String, act As Action(Of Form))
+        actions(key) = act
+    End Sub
+
+    Private Sub StartUi()
+        Dim ready As New ManualResetEvent(False)
+        uiThread = New Thread(Sub()
+                                  marshal = New Control()
+                                  marshal.CreateControl()
+                                  Dim ticker As New System.Windows.Forms.Timer With {.Interval = 30}
+                                  AddHandler ticker.Tick, AddressOf Tick
+                                  ticker.Start()
+                                  ready.Set()
+                                  Application.Run()
+                              End Sub)
+        uiThread.SetApartmentState(ApartmentState.STA)
+        uiThread.IsBackground = True
+        uiThread.Start()
+        ready.WaitOne()
+    End Sub
+
+    Private Sub Tick(sender As Object, e As EventArgs)
+        For Each f In Application.OpenForms.Cast(Of Form)().ToList()
+            If Not f.Visible OrElse handled.Contains(f) Then Continue For
+            Dim text = f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
+            Dim act As Action(Of Form) = Nothing
+            If text IsNot Nothing Then
+                handled.Add(f)
+                Messages.Add(CStr(text.GetValue(f)))
+                f.DialogResult = Answer
+            ElseIf actions.TryGetValue(If(f.Name <> "", f.Name, f.Text), act) Then
+                handled.Add(f)
+                actions.Remove(If(f.Name <> "", f.Name, f.Text))
+                Try
+                    act(f)
+                Catch ex As Exception
+                    If failure Is Nothing Then failure = ex
+                    f.Close()
+                End Try
+            End If
+        Next
+    End Sub
+
+    ''' <summary>Raises a protected On... event method, as the user's input would.</summary>
+    Public Sub Raise(target As Object, method As String, Optional args As EventArgs = Nothing)
+        If args Is Nothing Then args = EventArgs.Empty
+        Try
+            target.GetType().GetMethod(method, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public,
+                                       Nothing, {args.GetType()}, Nothing).Invoke(target, {args})
+        Catch ex As TargetInvocationException
+            Throw ex.InnerException
+        End Try
+    End Sub
+
+    Public Sub Press(target As Control, Optional button As MouseButtons = MouseButtons.Left)
+        Raise(target, "OnMouseDown", New MouseEventArgs(button, 1, 5, 5, 0))
+    End Sub
+
+    Public Sub DoubleClick(target As Control)
+        Raise(target, "OnMouseDoubleClick", New MouseEventArgs(MouseButtons.Left, 2, 5, 5, 0))
+    End Sub
+
+    ''' <summary>Selects the list row whose first column is text, and only that row.</summary>
+    Public Sub SelectRow(list As ListView, text As String)
+        For Each item As ListViewItem In list.Items
+            item.Selected = (item.Text = text)
+            If item.Selected Then item.Focused = True
+        Next
+    End Sub
+
+    ''' <summary>Column texts of each row.</summary>
+    Public Function Rows(list As ListView) As String()
+        Return list.Items.Cast(Of ListViewItem)().Select(Function(i) String.Join("|", i.SubItems.Cast(Of ListViewItem.ListViewSubItem)().Select(Function(s) s.Text))).ToArray()
+    End Function
+
+    ''' <summary>
+    ''' Mono's Process.Start runs a file named by the address relative to the working folder, so a
+    ''' script there shows that Process.Start received exactly this address.
+    ''' </summary>
+    Public Function ExpectOpened(address As String) As String
+        Dim spy = Path.Combine(Environment.CurrentDirectory, address)
+        Directory.CreateDirectory(Path.GetDirectoryName(spy))
+        File.WriteAllText(spy, "#!/bin/sh" & vbLf & "touch """ & spy & ".opened""" & vbLf)
+        Diagnostics.Process.Start("chmod", "+x """ & spy & """").WaitForExit()
+        Return spy & ".opened"
+    End Function
+
+    Public Function WasOpened(marker As String) As Boolean
+        For i = 1 To 50
+            If File.Exists(marker) Then Return True
+            Thread.Sleep(100)
+        Next
+        Return False
+    End Function
+End Module

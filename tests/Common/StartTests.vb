@@ -1,0 +1,28 @@
+''' <summary>Job 1: start.</summary>
+<Collection("program")>
+Public Class StartTests
+    Public Sub New()
+        Setup.Reset()
+    End Sub
+
+    <Fact>
+    Public Sub StartListsSeriesSortedWithStateAndColour()
+        AddSerie("3", "Zeta Ended", "1.1:2001-01-01:T 1.2:2001-01-08:F", status:="Ended")
+        AddSerie("1", "Alpha Today", "1.1:2001-01-01:T 1.2:" & Day(0) & ":F 1.3:" & Day(7) & ":F")
+        AddSerie("2", "Mid Running", "1.1:2001-01-01:F 1.2:2030-01-01:F")
+        AddSerie("4", "Boxed Away", "1.1:2001-01-01:F", arquived:="True")
+        StartProgram()
+        Gui.Run(Sub()
+                    Dim main = Forms.frm_main
+                    Assert.Equal({"Alpha Today|2001-01-01" & vbTab & "    s1 e1|" & Day(0) & "    s1 e2|Monday",
+                                  "Mid Running|2001-01-01" & vbTab & "    s1 e1|2030-01-01    s1 e2|Monday",
+                                  "Zeta Ended|2001-01-01" & vbTab & "    s1 e1|" & Lang(72) & "|Monday"}, Rows(main.lv_seriesName))
+                    Assert.Equal({Color.Orange, Color.Green, Color.Red}, main.lv_seriesName.Items.Cast(Of ListViewItem).Select(Function(i) i.ForeColor).ToArray())
+                    Assert.Equal(610, main.Width)
+                    Assert.Equal(Color.FromArgb(CInt(Config(9))), main.BackColor)
+                    Assert.NotNull(main.pb_0.Image)
+                    Assert.Equal(Lang(38), main.lv_seriesName.Columns(0).Text)
+                End Sub)
+        Assert.Empty(Gui.Messages)
+    End Sub
+End Class
