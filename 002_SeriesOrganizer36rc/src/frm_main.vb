@@ -247,6 +247,9 @@ Public Class frm_main
         loadManager.bWorkwer_savingSerie.RunWorkerAsync()
         loadManager.lab_loadText.Text = readLineTextFile(Application.StartupPath & "\data\lang\" & readLineTextFile(Application.StartupPath & "\data\soConfig.cfg", 1) & ".txt", 32)
         loadManager.ShowDialog()
+        ' Rebuilds the list once the worker is done, so updated and removed series show; the
+        ' worker itself runs on another thread and cannot reach this window.
+        loadManager.reloadArray()
     End Sub
 
     Private Sub pb_6_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles pb_6.MouseDown

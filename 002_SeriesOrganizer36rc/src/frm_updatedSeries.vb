@@ -3,7 +3,6 @@ Public Class frm_updatedSeries
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
         Me.Close()
         loadManager.Close()
-        loadManager.reloadArray()
     End Sub
 
     Private Sub frm_updatedSeries_Load(sender As Object, e As EventArgs) Handles MyBase.Load

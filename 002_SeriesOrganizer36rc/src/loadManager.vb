@@ -391,6 +391,7 @@ Public Class loadManager
                     End With
 
                     reader.Close()
+                    responseURL.Close()
 
                 Next
             Catch ex As Exception
@@ -422,8 +423,6 @@ Public Class loadManager
                             My.Computer.FileSystem.DeleteDirectory(Application.StartupPath & "\data\series\" & seri.idSerie & "\", FileIO.DeleteDirectoryOption.DeleteAllContents)
                         End If
 
-                        ' Rebuilds the list so the removed series disappears from the window.
-                        reloadArray()
 
                     Catch excep As Exception
 
@@ -440,7 +439,7 @@ Public Class loadManager
 
             If (readLineTextFile(Application.StartupPath & "\data\soConfig.cfg", 5) = "True" = True) And x = True Then
 
-                frm_updatedSeries.ShowDialog()
+                Me.Invoke(New MethodInvoker(AddressOf My.Forms.frm_updatedSeries.ShowDialog))
 
 
             End If

@@ -69,16 +69,21 @@ Public Module Gui
             If text IsNot Nothing Then
                 handled.Add(f)
                 Messages.Add(CStr(text.GetValue(f)))
-                f.DialogResult = Answer
+                Dim result = Answer
+                f.BeginInvoke(New MethodInvoker(Sub() f.DialogResult = result))
             ElseIf actions.TryGetValue(If(f.Name <> "", f.Name, f.Text), act) Then
                 handled.Add(f)
                 actions.Remove(If(f.Name <> "", f.Name, f.Text))
-                Try
-                    act(f)
-                Catch ex As Exception
-                    If failure Is Nothing Then failure = ex
-                    f.Close()
-                End Try
+                ' Posted to the window's own thread, so that this tick ends first and the timer
+                ' keeps answering the message boxes that the action may open.
+                f.BeginInvoke(New MethodInvoker(Sub()
+                                                          Try
+                                                              act(f)
+                                                          Catch ex As Exception
+                                                              If failure Is Nothing Then failure = ex
+                                                              f.Close()
+                                                          End Try
+                                                      End Sub))
             End If
         Next
     End Sub
@@ -126,6 +131,15 @@ Public Module Gui
         Diagnostics.Process.Start("chmod", "+x """ & spy & """").WaitForExit()
         Return spy & ".opened"
     End Function
+
+    ''' <summary>Waits up to five seconds for work that another thread finishes.</summary>
+    Public Sub WaitFor(condition As Func(Of Boolean))
+        For i = 1 To 100
+            If condition() Then Return
+            Application.DoEvents()
+            Thread.Sleep(50)
+        Next
+    End Sub
 
     Public Function WasOpened(marker As String) As Boolean
         For i = 1 To 50
