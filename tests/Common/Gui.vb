@@ -63,29 +63,33 @@ Public Module Gui
 
     Private Sub Tick(sender As Object, e As EventArgs)
         For Each f In Application.OpenForms.Cast(Of Form)().ToList()
-            If Not f.Visible OrElse handled.Contains(f) Then Continue For
+            If Not f.Visible OrElse Not handled.Add(f) Then Continue For
+            AddHandler f.VisibleChanged, AddressOf Hidden
             Dim text = f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
             Dim act As Action(Of Form) = Nothing
             If text IsNot Nothing Then
-                handled.Add(f)
                 Messages.Add(CStr(text.GetValue(f)))
                 Dim result = Answer
                 f.BeginInvoke(New MethodInvoker(Sub() f.DialogResult = result))
             ElseIf actions.TryGetValue(If(f.Name <> "", f.Name, f.Text), act) Then
-                handled.Add(f)
                 actions.Remove(If(f.Name <> "", f.Name, f.Text))
                 ' Posted to the window's own thread, so that this tick ends first and the timer
                 ' keeps answering the message boxes that the action may open.
                 f.BeginInvoke(New MethodInvoker(Sub()
-                                                          Try
-                                                              act(f)
-                                                          Catch ex As Exception
-                                                              If failure Is Nothing Then failure = ex
-                                                              f.Close()
-                                                          End Try
-                                                      End Sub))
+                                                    Try
+                                                        act(f)
+                                                    Catch ex As Exception
+                                                        If failure Is Nothing Then failure = ex
+                                                        f.Close()
+                                                    End Try
+                                                End Sub))
             End If
         Next
+    End Sub
+
+    Private Sub Hidden(sender As Object, e As EventArgs)
+        If Not DirectCast(sender, Form).Visible Then handled.Remove(DirectCast(sender, Form))
+        RemoveHandler DirectCast(sender, Form).VisibleChanged, AddressOf Hidden
     End Sub
 
     ''' <summary>Raises a protected On... event method, as the user's input would.</summary>
