@@ -2,14 +2,12 @@ Public Class frm_options
 
     Private Sub frm_options_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         cb_theme.Items.Clear()
-        ' This is the length of the themes folder prefix, cut from each full path. For example,
-        ' "...\data\themes\Dark" becomes "Dark".
-        Dim remove As Byte = (Application.StartupPath & "\data\themes\").ToString.Length
+        ' Each theme folder's own name is listed. For example, "...\data\themes\Dark" becomes "Dark".
         Dim files() As String = IO.Directory.GetDirectories(Application.StartupPath & "\data\themes\")
         Dim i As Integer = 0
         While i < files.Length
             Dim item As String = files(i)
-            cb_theme.Items.Add(item.Substring(remove))
+            cb_theme.Items.Add(IO.Path.GetFileName(item))
             i += 1
         End While
         cb_theme.SelectedItem = (loadManager.readLineTextFile(Application.StartupPath & "\data\soConfig.cfg", 2))
@@ -20,7 +18,7 @@ Public Class frm_options
         For Each fi In aryFi
             ' The file name minus ".txt" is the language name, used again to build
             ' "\data\lang\<name>.txt".
-            cb_language.Items.Add(fi.ToString.Replace(".txt", ""))
+            cb_language.Items.Add(fi.Name.Replace(".txt", ""))
         Next fi
         cb_language.SelectedItem = (loadManager.readLineTextFile(Application.StartupPath & "\data\soConfig.cfg", 1))
         If loadManager.readLineTextFile(Application.StartupPath & "\data\soConfig.cfg", 6) = "True" Then
@@ -195,6 +193,7 @@ Public Class frm_options
             Dim wClient As New System.Net.WebClient()
             Dim reader As New System.IO.StreamReader(wClient.OpenRead(url))
             Dim newUpdate As String = reader.ReadToEnd
+            reader.Close()
             new_version = CInt(newUpdate)
             If currVersion >= new_version Then
                 MsgBox(loadManager.readLineTextFile(Application.StartupPath & "\data\lang\" & loadManager.readLineTextFile(Application.StartupPath & "\data\soConfig.cfg", 1) & ".txt", 78), MsgBoxStyle.OkOnly)

@@ -11,12 +11,10 @@ Public Class frm_options
     Private Sub frm_options_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         'Loading themes and comboBox
         cb_theme.Items.Clear()
-        ' Directory.GetDirectories returns full paths beginning with this prefix, so cutting it
-        ' off leaves the folder name. With StartupPath "C:\app" the prefix is 19 characters and
+        ' Directory.GetDirectories returns full paths; the folder's own name is the theme, so
         ' "C:\app\data\themes\Dark" becomes "Dark".
-        Dim l As Byte = (Application.StartupPath + "\data\themes\").ToString.Length
         For Each dir As String In Directory.GetDirectories(Application.StartupPath + "\data\themes\")
-            cb_theme.Items.Add(dir.Substring(l))
+            cb_theme.Items.Add(Path.GetFileName(dir))
         Next
         cb_theme.SelectedItem = loadManager.readLineTextFile(Application.StartupPath + "\data\soConfig.cfg", 2)
 
@@ -26,7 +24,7 @@ Public Class frm_options
         Dim aryFi As IO.FileInfo() = di.GetFiles("*.txt")
         Dim fi As IO.FileInfo
         For Each fi In aryFi
-            cb_language.Items.Add(fi.ToString.Replace(".txt", ""))
+            cb_language.Items.Add(fi.Name.Replace(".txt", ""))
         Next
         cb_language.SelectedItem = loadManager.readLineTextFile(Application.StartupPath + "\data\soConfig.cfg", 1)
 
@@ -209,6 +207,7 @@ Public Class frm_options
             Dim Client As WebClient = New WebClient()
             Dim meuStream As StreamReader = New StreamReader(Client.OpenRead(link))
             Dim conteudo As String = meuStream.ReadToEnd()
+            meuStream.Close()
 
             ' CInt throws on text that is not a number, which the Catch below reports through
             ' showError.

@@ -320,7 +320,9 @@ Public Class loadManager
         Else
 
             ' Closing the form on success is what lets the ShowDialog call in reloadArray return.
-            Me.Close()
+            ' Setting DialogResult closes it even while another modal window is still the active
+            ' one, where Mono ignores a plain Close.
+            Me.DialogResult = DialogResult.OK
 
         End If
 
@@ -467,7 +469,7 @@ Public Class loadManager
         Else
 
             ' Closing on success ends the modal wait for this worker as well.
-            Me.Close()
+            Me.DialogResult = DialogResult.OK
 
         End If
 
