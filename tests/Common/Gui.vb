@@ -153,3 +153,18 @@ Public Module Gui
         Return False
     End Function
 End Module
+
+''' <summary>All test classes share one UI thread and the data folder, so they run one at a time.</summary>
+<CollectionDefinition("program")>
+Public Class ProgramCollection
+    Implements ICollectionFixture(Of UiThread)
+End Class
+
+''' <summary>Ends the UI thread's message loop once every test has run.</summary>
+Public Class UiThread
+    Implements IDisposable
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Gui.Run(Sub() Application.ExitThread())
+    End Sub
+End Class
