@@ -35,6 +35,7 @@ Public Class frm_Others
             ' root.
             Dim myWebRequest As XmlReader = XmlReader.Create("http://www.thetvdb.com/api/YOUR_API_KEY/series/" + idserie + "/all/en.xml")
             Dim file As XElement = XElement.Load(myWebRequest)
+            myWebRequest.Close()
             For Each el As XElement In file.Elements
                 If el.Name.ToString = "Series" Then
                     ' Each empty field shows language entry 72 instead. Only Runtime gets the "
@@ -118,6 +119,7 @@ Public Class frm_Others
             'Carica BANNER SERIE
             myWebRequest = XmlReader.Create("http://www.thetvdb.com/api/YOUR_API_KEY/series/" + idserie + "/banners.xml")
             file = XElement.Load(myWebRequest)
+            myWebRequest.Close()
             ' All three lists are refilled from scratch on each load.
             bannersArraySeries.Clear()
             bannersArraySeason.Clear()

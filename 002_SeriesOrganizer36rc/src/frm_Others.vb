@@ -44,6 +44,7 @@ Public Class frm_Others
             ' failure keep their partial contents.
             Dim thetvdb As XmlReader = XmlReader.Create("http://www.thetvdb.com/api/YOUR_API_KEY/series/" & idserie & "/all/en.xml")
             Dim series As XElement = XElement.Load(thetvdb)
+            thetvdb.Close()
             For Each serie As XElement In series.Elements
                 If serie.Name.ToString() = "Series" Then
                     If serie.Elements("Runtime").Value = "" Then
@@ -126,6 +127,7 @@ Public Class frm_Others
 
             Dim thetvdbbanner As XmlReader = XmlReader.Create("http://www.thetvdb.com/api/YOUR_API_KEY/series/" & idserie & "/banners.xml")
             Dim serieBanner As XElement = XElement.Load(thetvdbbanner)
+            thetvdbbanner.Close()
             bannersArraySeries.Clear()
             bannersArraySeason.Clear()
             bannersArrayPoster.Clear()
@@ -168,7 +170,7 @@ Public Class frm_Others
                 pb_poster.ImageLocation = bannersArrayPoster.Item(0).ToString
             End If
         Catch ex As Exception
-            showError(ex.ToString, ex.Message)
+            showError(ex.ToString, 0)
         End Try
     End Sub
 

@@ -82,3 +82,38 @@ Public Class CatalogueTests
         Assert.Equal("TFFF", Viewed("70003"))
     End Sub
 End Class
+
+''' <summary>What the online jobs do when the catalogue cannot be reached.</summary>
+<Collection("program")>
+Public Class OfflineTests
+    Public Sub New()
+        Setup.Reset()
+    End Sub
+
+    <Fact>
+    Public Sub SearchUpdateAndDetailsReportTheFailure()
+        AddSerie("70001", "Harbour Lights", "1.1:2019-01-07:F", lastupdated:="1")
+        StartProgram()
+        Dim proxy = Net.WebRequest.DefaultWebProxy
+        Net.WebRequest.DefaultWebProxy = New Net.WebProxy("http://127.0.0.1:1")
+        Try
+            Gui.OnShow("form_addSeries", Sub(f)
+                                             DirectCast(f, form_addSeries).tb_searchSerie.Text = "harbour"
+                                             DirectCast(f, form_addSeries).bt_searchSerie.PerformClick()
+                                             f.Close()
+                                         End Sub)
+            Gui.Run(Sub() Gui.Press(Forms.frm_main.pb_0))
+            Gui.Run(Sub() Gui.Press(Forms.frm_main.pb_5))
+            Assert.Equal({Lang(2), Lang(2)}, Gui.Messages)
+            Gui.Run(Sub()
+                        SelectRow(Forms.frm_main.lv_seriesName, "Harbour Lights")
+                        Gui.Press(Forms.frm_main.pb_7)
+                    End Sub)
+            Assert.Equal(4, Gui.Messages.Count)
+            Assert.Contains("WebException", Gui.Messages(3))
+        Finally
+            Net.WebRequest.DefaultWebProxy = proxy
+        End Try
+        Assert.Equal("1", SavedSerie("70001").Element("Series").Element("lastupdated").Value)
+    End Sub
+End Class

@@ -26,3 +26,41 @@ Public Class StartTests
         Assert.Empty(Gui.Messages)
     End Sub
 End Class
+
+''' <summary>Job 1's second instance and job 11's two automatic updates.</summary>
+<Collection("program")>
+Public Class StartBranchTests
+    Public Sub New()
+        Setup.Reset()
+    End Sub
+
+    <Fact>
+    Public Sub ASecondInstanceShowsMessage46AndQuits()
+        Dim twin = Path.Combine(Stubs, Diagnostics.Process.GetCurrentProcess().ProcessName)
+        File.Copy("/bin/sleep", twin)
+        Diagnostics.Process.Start("chmod", "+x """ & twin & """").WaitForExit()
+        Dim other = Diagnostics.Process.Start(twin, "30")
+        Try
+            Gui.Run(Sub() Forms.frm_main.Show())
+            Assert.Equal({Lang(46)}, Gui.Messages)
+            Gui.Run(Sub() Assert.Empty(Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Visible)))
+        Finally
+            other.Kill()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub UpdateRunsAtStartAndAtTheSetHour()
+        AddSerie("70002", "The Glass Orchard", "1.1:2015-03-05:T", lastupdated:="1")
+        SetConfig(5, "False")
+        SetConfig(6, "True")
+        SetConfig(7, "True;" & Format(Now, "%H"))
+        StartProgram()
+        Assert.Equal("TFFF", Viewed("70002"))
+        Dim record = Path.Combine(Stubs, "catalogue", "70002.xml")
+        File.WriteAllText(record, File.ReadAllText(record).Replace("1300000200", "1300000999"))
+        Gui.Run(Sub() Gui.Raise(Forms.frm_main.tmr_update, "OnTick"))
+        Assert.Equal("1300000999", SavedSerie("70002").Element("Series").Element("lastupdated").Value)
+        Assert.Empty(Gui.Messages)
+    End Sub
+End Class
