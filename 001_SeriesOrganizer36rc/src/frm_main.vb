@@ -397,12 +397,14 @@ Public Class frm_main
 
     Private Sub pb_12_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles pb_12.MouseDown
         sender.size = New Size(20, 20)
+        ' The widths are in the designer's units (6-pixel characters); the controls were scaled to
+        ' the display's font, so the window is scaled the same way.
         If seeExpanded Then
-            Me.Width = 610
+            Me.Width = 610 * CurrentAutoScaleDimensions.Width / 6
             seeExpanded = False
             loadManager.writeLineTextFile(Application.StartupPath & "\data\soConfig.cfg", 4, "False")
         Else
-            Me.Width = 1320
+            Me.Width = 1320 * CurrentAutoScaleDimensions.Width / 6
             seeExpanded = True
             loadManager.writeLineTextFile(Application.StartupPath & "\data\soConfig.cfg", 4, "True")
         End If

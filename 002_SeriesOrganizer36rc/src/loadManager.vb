@@ -958,13 +958,15 @@ Public Class loadManager
         frm_main.pb_19.Image = Image.FromStream(imageFile19)
         imageFile19.Close()
 
+        ' The widths are in the designer's units (6-pixel characters); the controls were scaled to
+        ' the display's font, so the window is scaled the same way.
         If loadManager.readLineTextFile(Application.StartupPath + "\data\soConfig.cfg", 4) = ("True") = True Then
 
-            frm_main.Width = 1320
+            frm_main.Width = 1320 * frm_main.CurrentAutoScaleDimensions.Width / 6
             frm_main.seeExpanded = True
         Else
 
-            frm_main.Width = 610
+            frm_main.Width = 610 * frm_main.CurrentAutoScaleDimensions.Width / 6
             frm_main.seeExpanded = False
         End If
 

@@ -92,6 +92,11 @@ Public Module Setup
         Return String.Concat(SavedSerie(id).Elements("Episode").Select(Function(e) If(e.Element("viewed").Value = "True", "T", "F")))
     End Function
 
+    ''' <summary>A width in the designer's units (its characters are 6 pixels wide), in this display's pixels.</summary>
+    Public Function Designed(form As Form, width As Integer) As Integer
+        Return CInt(width * form.CurrentAutoScaleDimensions.Width / 6)
+    End Function
+
     ''' <summary>Shows the main window as the program starts it, so its Load runs.</summary>
     Public Sub StartProgram()
         Gui.Run(Sub() Forms.frm_main.Show())

@@ -18,7 +18,7 @@ Public Class StartTests
                                   "Mid Running|2001-01-01" & vbTab & "    s1 e1|2030-01-01    s1 e2|Monday",
                                   "Zeta Ended|2001-01-01" & vbTab & "    s1 e1|" & Lang(72) & "|Monday"}, Rows(main.lv_seriesName))
                     Assert.Equal({Color.Orange, Color.Green, Color.Red}, main.lv_seriesName.Items.Cast(Of ListViewItem).Select(Function(i) i.ForeColor).ToArray())
-                    Assert.Equal(610, main.Width)
+                    Assert.Equal(Designed(main, 610), main.Width)
                     Assert.Equal(Color.FromArgb(CInt(Config(9))), main.BackColor)
                     Assert.NotNull(main.pb_0.Image)
                     Assert.Equal(Lang(38), main.lv_seriesName.Columns(0).Text)

@@ -13,11 +13,11 @@ Public Class WindowTests
         StartProgram()
         Gui.Run(Sub()
                     Dim main = Forms.frm_main
-                    Assert.Equal(1320, main.Width)
+                    Assert.Equal(Designed(main, 1320), main.Width)
                     Gui.Press(main.pb_11)
                     Assert.True(main.TopMost)
                     Gui.Press(main.pb_12)
-                    Assert.Equal(610, main.Width)
+                    Assert.Equal(Designed(main, 610), main.Width)
                     Assert.Equal("False", Config(4))
                     main.WindowState = FormWindowState.Minimized
                     WaitFor(Function() Not main.Visible)
