@@ -72,8 +72,9 @@ Public Class frm_main
     Sub CheckForExistingInstance()
         Try
             If Process.GetProcessesByName(Process.GetCurrentProcess.ProcessName).Length > 1 Then
-                MsgBox(loadManager.readLineTextFile(Application.StartupPath & "\data\lang\" & loadManager.readLineTextFile(Application.StartupPath & "\data\soConfig.cfg", 1) & ".txt", 46), vbOKOnly, MessageBoxIcon.Warning)
+                MsgBox(loadManager.readLineTextFile(Application.StartupPath & "\data\lang\" & loadManager.readLineTextFile(Application.StartupPath & "\data\soConfig.cfg", 1) & ".txt", 46), vbOKOnly Or vbExclamation)
                 Application.Exit()
+                End
             End If
 
         Catch

@@ -92,6 +92,7 @@ Public Class frm_main
             If Process.GetProcessesByName(Process.GetCurrentProcess.ProcessName).Length > 1 Then
                 MsgBox(readLineTextFile(Application.StartupPath & "\data\lang\" & readLineTextFile(Application.StartupPath & "\data\soConfig.cfg", 1) & ".txt", 46), MsgBoxStyle.OkOnly Or MsgBoxStyle.Exclamation)
                 Application.Exit()
+                End
                 Exit Sub
             End If
         Catch

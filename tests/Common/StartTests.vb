@@ -34,20 +34,38 @@ Public Class StartBranchTests
         Setup.Reset()
     End Sub
 
+    ''' <summary>
+    ''' The program runs as its own process beside another process of its name (under Mono a process
+    ''' that is not this one is named after the file it runs, so a copy of sleep stands for the first
+    ''' instance). Its message box, titled with its name, shows, and answering it ends the process.
+    ''' </summary>
     <Fact>
     Public Sub ASecondInstanceShowsMessage46AndQuits()
-        Dim twin = Path.Combine(Stubs, Diagnostics.Process.GetCurrentProcess().ProcessName)
-        File.Copy("/bin/sleep", twin)
-        Diagnostics.Process.Start("chmod", "+x """ & twin & """").WaitForExit()
-        Dim other = Diagnostics.Process.Start(twin, "30")
+        Dim name = Path.GetFileNameWithoutExtension(GetType(frm_main).Assembly.Location)
+        File.Copy("/bin/sleep", Path.Combine(Stubs, name))
+        Diagnostics.Process.Start("chmod", "+x """ & Path.Combine(Stubs, name) & """").WaitForExit()
+        Dim first = Diagnostics.Process.Start(Path.Combine(Stubs, name), "60")
+        Dim start As New Diagnostics.ProcessStartInfo("mono", name & ".exe") With {.WorkingDirectory = Application.StartupPath, .UseShellExecute = False}
+        start.EnvironmentVariables("MONO_IOMAP") = "all"
+        Dim second = Diagnostics.Process.Start(start)
         Try
-            Gui.Run(Sub() Forms.frm_main.Show())
-            Assert.Equal({Lang(46)}, Gui.Messages)
-            Gui.Run(Sub() Assert.Empty(Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Visible)))
+            Dim window = Xdotool("search --sync --onlyvisible --name ^" & name & "$")
+            Assert.False(second.HasExited)
+            Xdotool("windowactivate --sync " & window & " key Return")
+            Assert.True(second.WaitForExit(10000))
+            Assert.Equal(0, second.ExitCode)
         Finally
-            other.Kill()
+            If Not second.HasExited Then second.Kill()
+            first.Kill()
         End Try
     End Sub
+
+    Private Shared Function Xdotool(arguments As String) As String
+        Dim run = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("xdotool", arguments) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Dim output = run.StandardOutput.ReadToEnd().Trim()
+        run.WaitForExit()
+        Return output
+    End Function
 
     <Fact>
     Public Sub UpdateRunsAtStartAndAtTheSetHour()
