@@ -76,14 +76,12 @@ Public Module StandIn
                                                                From name In {"SeriesName", "banner", "Overview", "FirstAired", "IMDB_ID"}
                                                                Select s.Element(name))))
         End If
-        If segments.Length = 5 AndAlso segments(0) = "api" AndAlso segments(2) = "series" Then
+        If segments.Length >= 5 AndAlso segments(0) = "api" AndAlso segments(2) = "series" Then
             Dim record = Catalogue().FirstOrDefault(Function(d) d.Element("Series").Element("id").Value = segments(3))
             If record Is Nothing Then Return Nothing
-            If segments(4) = "banners.xml" Then Return Xml(New XElement("Banners", record.Elements("Banner")))
-        ElseIf segments.Length = 6 AndAlso segments(0) = "api" AndAlso segments(2) = "series" AndAlso segments(4) = "all" AndAlso segments(5) = "en.xml" Then
-            Dim record = Catalogue().FirstOrDefault(Function(d) d.Element("Series").Element("id").Value = segments(3))
-            If record Is Nothing Then Return Nothing
-            Return Xml(New XElement("Data", record.Elements().Where(Function(e) e.Name <> "Banner")))
+            Dim file = String.Join("/", segments.Skip(4))
+            If file = "banners.xml" Then Return Xml(New XElement("Banners", record.Elements("Banner")))
+            If file = "all/en.xml" Then Return Xml(New XElement("Data", record.Elements().Where(Function(e) e.Name <> "Banner")))
         ElseIf segments(0) = "banners" Then
             Dim picture = address.AbsolutePath.Substring("/banners/".Length)
             If Catalogue().Any(Function(d) d.Descendants().Any(Function(e) (e.Name = "banner" OrElse e.Name = "BannerPath") AndAlso e.Value = picture)) Then

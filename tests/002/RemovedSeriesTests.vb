@@ -13,6 +13,6 @@ Public Class RemovedSeriesTests
         Gui.Run(Sub() Gui.Press(Forms.frm_main.pb_5))
         Assert.Equal({Lang(82)}, Gui.Messages)
         Assert.False(Directory.Exists(Path.Combine(DataDir, "series", "99")))
-        Gui.Run(Sub() Assert.Equal({"The Glass Orchard"}, Forms.frm_main.lv_seriesName.Items.Cast(Of ListViewItem).Select(Function(i) i.Text)))
+        Gui.Run(Sub() Assert.Equal({"The Glass Orchard"}, Listed()))
     End Sub
 End Class

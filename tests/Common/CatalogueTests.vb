@@ -56,7 +56,7 @@ Public Class CatalogueTests
         Assert.True(File.Exists(Path.Combine(DataDir, "series", "70001", "70001.jpg")))
         Assert.Equal("FFFFF", Viewed("70001"))
         Assert.Equal("T", Viewed("70003"))
-        Gui.Run(Sub() Assert.Equal({"Harbour Lights", "Harbour Patrol"}, Forms.frm_main.lv_seriesName.Items.Cast(Of ListViewItem).Select(Function(i) i.Text)))
+        Gui.Run(Sub() Assert.Equal({"Harbour Lights", "Harbour Patrol"}, Listed()))
     End Sub
 
     <Fact>

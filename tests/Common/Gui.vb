@@ -119,6 +119,11 @@ Public Module Gui
         Next
     End Sub
 
+    ''' <summary>The series names the main window lists.</summary>
+    Public Function Listed() As String()
+        Return Forms.frm_main.lv_seriesName.Items.Cast(Of ListViewItem).Select(Function(i) i.Text).ToArray()
+    End Function
+
     ''' <summary>Column texts of each row.</summary>
     Public Function Rows(list As ListView) As String()
         Return list.Items.Cast(Of ListViewItem)().Select(Function(i) String.Join("|", i.SubItems.Cast(Of ListViewItem.ListViewSubItem)().Select(Function(s) s.Text))).ToArray()

@@ -8,10 +8,6 @@ Public Class SeriesTests
         StartProgram()
     End Sub
 
-    Private Function Listed() As String()
-        Return Forms.frm_main.lv_seriesName.Items.Cast(Of ListViewItem).Select(Function(i) i.Text).ToArray()
-    End Function
-
     <Fact>
     Public Sub RemoveDeletesTheFolderAfterConfirmation()
         Gui.Answer = DialogResult.Yes
