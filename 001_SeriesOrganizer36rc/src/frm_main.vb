@@ -659,7 +659,11 @@ Public Class frm_main
                 If Not cb_searchSub.SelectedIndex = -1 Then
                     Dim s() As String = loadManager.readLineTextFile(Application.StartupPath & "\data\soConfig.cfg", 3).Split(";")
                     Dim ss As String = s(cb_searchSub.SelectedIndex).Split("*")(1).Replace("$", lv_seriesName.Items(seleccionado).Text)
-                    Process.Start(ss)
+                    Try
+                        Process.Start(ss)
+                    Catch ex As Exception
+                        loadManager.showError(ex.ToString, 1)
+                    End Try
                 End If
             End If
         Else

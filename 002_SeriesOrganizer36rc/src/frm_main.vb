@@ -631,7 +631,11 @@ Public Class frm_main
             Exit Sub
         End If
         Dim lines() As String = readLineTextFile(Application.StartupPath & "\data\soConfig.cfg", 3).Split(";")
-        Process.Start(lines(cb_searchSub.SelectedIndex).Split("*")(1).Replace("$", lv_seriesName.Items(varlvIndex).Text))
+        Try
+            Process.Start(lines(cb_searchSub.SelectedIndex).Split("*")(1).Replace("$", lv_seriesName.Items(varlvIndex).Text))
+        Catch ex As Exception
+            showError(ex.ToString, 1)
+        End Try
 
     End Sub
 

@@ -97,6 +97,7 @@ Public Class LinkTests
 
     <Fact>
     Public Sub SiteSearchAndImdbOpenTheSeriesPages()
+        ' Subtitles has no opener here: its address cannot be opened, error 1 shows and the program goes on.
         AddSerie("7", "Alpha Beta", "1.1:2001-01-01:F")
         StartProgram()
         Dim site = ExpectOpened("http://en.wikipedia.org/wiki/Special:Search?search=Alpha Beta")
@@ -105,11 +106,13 @@ Public Class LinkTests
                     Dim main = Forms.frm_main
                     Gui.Press(main.pb_16)
                     SelectRow(main.lv_seriesName, "Alpha Beta")
+                    main.cb_searchSub.SelectedIndex = 0
+                    Gui.Press(main.pb_16)
                     main.cb_searchSub.SelectedIndex = 1
                     Gui.Press(main.pb_16)
                     Gui.Raise(main.lab_IMDB, "OnLinkClicked", New LinkLabelLinkClickedEventArgs(New LinkLabel.Link()))
                 End Sub)
-        Assert.Equal({Lang(25)}, Gui.Messages)
+        Assert.Equal({Lang(25), Lang(1)}, Gui.Messages)
         Assert.True(WasOpened(site))
         Assert.True(WasOpened(imdb))
     End Sub
