@@ -9,10 +9,11 @@ Public Class form_addSeries
         ' An empty box never reaches the web call and goes to showError with code 3.
         If Me.tb_searchSerie.Text <> "" Then                                                                                                                                                                                                     ' CASO O UTILIZADOR TENHA INSERIDO UMA SÉRIE (LETRAS, NÚMEROS, ...).
             Try
-                ' The old result file is removed first, so a failed download cannot leave earlier
-                ' results for the selection handler to read.
+                ' The old result file and the names read from it are removed first, so a failed
+                ' download cannot leave earlier results for the selection handler to read.
                 If My.Computer.FileSystem.FileExists(Application.StartupPath & "\data\searchTemp.xml") = True Then                                                                                'SE EXISTIR UMA PESQUISA ANTERIOR É ELIMINADA.  
                     My.Computer.FileSystem.DeleteFile(Application.StartupPath & "\data\searchTemp.xml")                                                                                                          ' iNICIALIZINANDO VARIAVEIS DE DESCARREGAMENTO, NAVEGAÇÃO E LEITURA.
+                    Me.lb_seriesName.Items.Clear()
                 End If
                 ' Download and parse errors go to showError with code 2; errors deleting the old
                 ' file reach the outer catch with code 1.
@@ -23,8 +24,8 @@ Public Class form_addSeries
                     ds.DownloadFile("http://thetvdb.com/api/GetSeries.php?seriesname=" & Uri.EscapeDataString(Me.tb_searchSerie.Text), Application.StartupPath & "\data\searchTemp.xml")               ' DESCARREGA XML COM INFORMAÇÃO DAS SÉRIES COM NOMES SEMELHANTES
                     Dim reader As XmlReader = XmlReader.Create(Application.StartupPath & "\data\searchTemp.xml")                                                                                                  ' LÊ ACIMA MENCIONADO XML.
                     Dim xmlDoc As XElement = XElement.Load(reader)
-                    ' The list is cleared only after the download and parse succeed, so a failed
-                    ' search keeps the previous names.
+                    ' The list is filled only after the download and parse succeed, so a failed
+                    ' search lists nothing.
                     Me.lb_seriesName.Items.Clear()                                                                                                                                ' LIMPA A TEMPLATE PARA INCLUSÃO NA M.E.
                     ' Each child of the root is one series record, added in file order.
                     For Each book As XElement In xmlDoc.Elements()                                                                                                      ' PARA TODO O ELEMENTO XML, INSERE COMO ITEM O NOME DA SÉRIE.
@@ -61,9 +62,11 @@ Public Class form_addSeries
                     Me.pb_banner.Image = Image.FromStream(fs)
                     fs.Close()
                 End If
-                ' An empty IMDB_ID leaves link as it was.
+                ' An empty IMDB_ID empties link, so no earlier series' page opens.
                 If book.<IMDB_ID>.Value <> "" Then
                     Me.link = book.<IMDB_ID>.Value
+                Else
+                    Me.link = ""
                 End If
                 If book.<Overview>.Value <> "" Then                                                                                                                                          ' SE TIVER INFORMAÇÃO NO OVERVIEW.
                     Me.rtb_overview.Text = book.<Overview>.Value                                                                                                                        ' DEFINE RICHTEXTBOX OVERVIEW
@@ -131,5 +134,6 @@ Public Class form_addSeries
         ' The error image stays as a placeholder until a selection sets a banner.
         Dim fs As New FileStream(Application.StartupPath & "\data\themes\error.jpg", FileMode.Open, FileAccess.Read)
         pb_banner.Image = Image.FromStream(fs)
+        fs.Close()
     End Sub
 End Class

@@ -6,7 +6,7 @@ Imports System.Xml
 Public Class frm_Others
     Public idserie As String = ""
     Public Class serieExtra
-        Public epNumber As Integer
+        Public epNumber As String
         Public epName As String
         Public aired As String
         Public Overview As String
@@ -83,8 +83,6 @@ Public Class frm_Others
                         eNew.epName = loadManager.readLineTextFile(Application.StartupPath & "\data\lang\" & loadManager.readLineTextFile(Application.StartupPath & "\data\soConfig.cfg", 1) & ".txt", 72)
                     End If
                     If el.<EpisodeNumber>.Value <> "" Then
-                        ' This converts to Integer implicitly. A non-numeric value throws, and the
-                        ' Catch then ends the whole load, banners included.
                         eNew.epNumber = el.<EpisodeNumber>.Value
                     Else
                         eNew.epNumber = loadManager.readLineTextFile(Application.StartupPath & "\data\lang\" & loadManager.readLineTextFile(Application.StartupPath & "\data\soConfig.cfg", 1) & ".txt", 72)

@@ -503,7 +503,7 @@ Public Class frm_main
                         If s.SeriesName = lv_seriesName.Items(selecionado).Text Then
                             If Not s.userLink1 = "" Then
                                 Try
-                                    If s.userLink1.Contains("http://") Then
+                                    If s.userLink1.Contains("http://") Or s.userLink1.Contains("https://") Then
                                         Process.Start(s.userLink1)
                                     Else
                                         Process.Start("http://" & s.userLink1)
@@ -628,10 +628,9 @@ Public Class frm_main
 
                     If ep.SeasonNumber = cb_season.Text Then
                         If Not ep.EpisodeNumber = "" Then
-                            ' Rows map to episodes by position: row 0 is episode 1, row 4 is
-                            ' episode 5. This holds only while the season's episodes are numbered
-                            ' 1..n with no gaps.
-                            If CDbl(ep.EpisodeNumber) = e.Index + 1 Then
+                            ' The row shows its episode's number, so a season may start anywhere
+                            ' and have gaps.
+                            If ep.EpisodeNumber = lv_episodes.Items(e.Index).Text Then
                                 If e.NewValue = CheckState.Checked Then
                                     ep.viewed = True
                                 Else
@@ -694,8 +693,8 @@ Public Class frm_main
                                     ep.viewed = True
                                     ' reloadingChecks is False by now, so setting Checked here
                                     ' also raises lv_episodes_ItemCheck, which writes the series
-                                    ' as well. Rows are addressed as EpisodeNumber - 1.
-                                    lv_episodes.Items(CInt(ep.EpisodeNumber) - 1).Checked = True
+                                    ' as well. The row is the one showing this episode number.
+                                    lv_episodes.FindItemWithText(ep.EpisodeNumber, False, 0, False).Checked = True
                                 End If
                             End If
                             loadManager.writeSerieToXml(s)
@@ -726,7 +725,7 @@ Public Class frm_main
                             If ep.SeasonNumber = cb_season.Text Then
                                 If Not ep.EpisodeNumber = "" Then
                                     ep.viewed = False
-                                    lv_episodes.Items(CInt(ep.EpisodeNumber) - 1).Checked = False
+                                    lv_episodes.FindItemWithText(ep.EpisodeNumber, False, 0, False).Checked = False
                                 End If
                             End If
                             loadManager.writeSerieToXml(s)
@@ -1206,7 +1205,7 @@ Public Class frm_main
                         If s.SeriesName = lv_seriesName.Items(selecionado).Text Then
                             If Not s.userLink1 = "" Then
                                 Try
-                                    If s.userLink1.Contains("http://") Then
+                                    If s.userLink1.Contains("http://") Or s.userLink1.Contains("https://") Then
                                         Process.Start(s.userLink1)
                                     Else
                                         Process.Start("http://" & s.userLink1)
@@ -1242,7 +1241,7 @@ Public Class frm_main
                                     loadManager.showError("Ups", 29)
                                 Else
                                     If Not resp = "" Then
-                                        s.userLink1 = IIf(resp.Contains("http://"), resp, "http://" & resp)
+                                        s.userLink1 = IIf(resp.Contains("http://") Or resp.Contains("https://"), resp, "http://" & resp)
                                         loadManager.writeSerieToXml(s)
                                     End If
                                 End If
@@ -1265,7 +1264,7 @@ Public Class frm_main
                         If s.SeriesName = lv_seriesName.Items(selecionado).Text Then
                             If Not s.userLink2 = "" Then
                                 Try
-                                    If s.userLink2.Contains("http://") Then
+                                    If s.userLink2.Contains("http://") Or s.userLink2.Contains("https://") Then
                                         Process.Start(s.userLink2)
                                     Else
                                         Process.Start("http://" & s.userLink2)
@@ -1299,7 +1298,7 @@ Public Class frm_main
                                 loadManager.showError("Ups", 29)
                             Else
                                 If Not resp = "" Then
-                                    s.userLink2 = IIf(resp.Contains("http://"), resp, "http://" & resp)
+                                    s.userLink2 = IIf(resp.Contains("http://") Or resp.Contains("https://"), resp, "http://" & resp)
                                     loadManager.writeSerieToXml(s)
                                 End If
                             End If
@@ -1322,7 +1321,7 @@ Public Class frm_main
                         If s.SeriesName = lv_seriesName.Items(selecionado).Text Then
                             If Not s.userLink3 = "" Then
                                 Try
-                                    If s.userLink3.Contains("http://") Then
+                                    If s.userLink3.Contains("http://") Or s.userLink3.Contains("https://") Then
                                         Process.Start(s.userLink3)
                                     Else
                                         Process.Start("http://" & s.userLink3)
@@ -1356,7 +1355,7 @@ Public Class frm_main
                                 loadManager.showError("Ups", 29)
                             Else
                                 If Not resp = "" Then
-                                    s.userLink3 = IIf(resp.Contains("http://"), resp, "http://" & resp)
+                                    s.userLink3 = IIf(resp.Contains("http://") Or resp.Contains("https://"), resp, "http://" & resp)
                                     loadManager.writeSerieToXml(s)
                                 End If
                             End If
@@ -1430,7 +1429,7 @@ Public Class frm_main
                         lk3.DropDownItems.Add(ms3)
                         lk3.DropDownItems.Add(ms6)
 
-                        ms_Links.Show(e.X, e.Y)
+                        ms_Links.Show(lv_seriesName, e.Location)
 
                         AddHandler ms1.Click, AddressOf ms_Link1_Go_Click
                         AddHandler ms4.Click, AddressOf ms_Link1_Edit_Click

@@ -23,15 +23,16 @@ Public Class form_addSeries
             loadManager.showError("Ups", 3)
         Else
             Try
-                ' The old result file is removed first so an earlier search is never read back if
-                ' this download fails.
+                ' The old result file and the names read from it are removed first so an earlier
+                ' search is never read back if this download fails.
                 If My.Computer.FileSystem.FileExists(Application.StartupPath + "\data\searchTemp.xml") Then
                     My.Computer.FileSystem.DeleteFile(Application.StartupPath + "\data\searchTemp.xml")
+                    lb_seriesName.Items.Clear()
                 End If
                 Try
                     Dim xmlFile As System.Net.WebClient = New System.Net.WebClient()
 
-                    xmlFile.DownloadFile("http://thetvdb.com/api/GetSeries.php?seriesname=" + tb_searchSerie.Text, Application.StartupPath + "\data\searchTemp.xml")
+                    xmlFile.DownloadFile("http://thetvdb.com/api/GetSeries.php?seriesname=" + Uri.EscapeDataString(tb_searchSerie.Text), Application.StartupPath + "\data\searchTemp.xml")
 
                     Dim reader As XmlReader 'Cria uma instância de um objeto XMLReader para manipular o docunto XML
                     reader = XmlReader.Create(Application.StartupPath + "\data\searchTemp.xml")
@@ -81,9 +82,11 @@ Public Class form_addSeries
                     pb_banner.Image = Image.FromStream(bimage)
                     bimage.Close()
                 End If
-                ' An empty IMDb id leaves link as it was.
+                ' An empty IMDb id empties link, so no earlier series' page opens.
                 If x.Elements("IMDB_ID").Value <> "" Then
                     link = x.Elements("IMDB_ID").Value
+                Else
+                    link = ""
                 End If
                 If x.Elements("Overview").Value <> "" Then
                     rtb_overview.Text = x.Elements("Overview").Value
@@ -145,5 +148,6 @@ Public Class form_addSeries
 
         Dim barra As New FileStream(Application.StartupPath + "\data\themes\error.jpg", FileMode.Open, FileAccess.Read)
         pb_banner.Image = Image.FromStream(barra)
+        barra.Close()
     End Sub
 End Class

@@ -112,7 +112,7 @@ Public Class frm_Others
             ' The ArrayList yields Object, so the fields are looked up by name at run time.
             For Each episode In eps
                 Dim ep As New ListViewItem
-                ' The Integer episode number is turned into text for the first column.
+                ' The episode number, or the placeholder when it is empty, fills the first column.
                 ep.Text = episode.epNumber
                 ep.SubItems.Add(episode.aired)
                 ep.SubItems.Add(episode.epName)
@@ -182,7 +182,7 @@ Public Class frm_Others
     ''' the feed value was empty.
     ''' </summary>
     Public Class serieExtra
-        Public epNumber As Integer
+        Public epNumber As String
         Public epName As String
         Public aired As String
         Public Overview As String

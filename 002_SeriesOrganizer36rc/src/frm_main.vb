@@ -245,12 +245,15 @@ Public Class frm_main
         updateSeries()
     End Sub
     Sub updateSeries()
+        ' Set for every update, so the update timer does not start another one meanwhile.
+        updating = True
         loadManager.bWorkwer_savingSerie.RunWorkerAsync()
         loadManager.lab_loadText.Text = readLineTextFile(Application.StartupPath & "\data\lang\" & readLineTextFile(Application.StartupPath & "\data\soConfig.cfg", 1) & ".txt", 32)
         loadManager.ShowDialog()
         ' Rebuilds the list once the worker is done, so updated and removed series show; the
-        ' worker itself runs on another thread and cannot reach this window.
+        ' worker itself runs on another thread and does not rebuild it.
         loadManager.reloadArray()
+        updating = False
     End Sub
 
     Private Sub pb_6_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles pb_6.MouseDown
@@ -488,7 +491,7 @@ Public Class frm_main
             End If
             If serie.userLink1 <> "" Then
                 Try
-                    If serie.userLink1.Contains("http://") = False Then
+                    If (serie.userLink1.Contains("http://") Or serie.userLink1.Contains("https://")) = False Then
                         Process.Start("http://" & serie.userLink1)
                     Else
                         Process.Start(serie.userLink1)
@@ -603,9 +606,8 @@ Public Class frm_main
             If episode.EpisodeNumber = "" Then
                 Continue For
             End If
-            ' Row e.Index is paired with episode number e.Index + 1. The right episode is found
-            ' only when the season's episodes are numbered 1, 2, 3… in list order.
-            If CDbl(episode.EpisodeNumber) <> e.Index + 1 Then
+            ' Row e.Index is paired with the episode whose number it shows.
+            If episode.EpisodeNumber <> lv_episodes.Items(e.Index).Text Then
                 Continue For
             End If
             If e.NewValue = CheckState.Checked Then
@@ -657,10 +659,9 @@ Public Class frm_main
                 If episode.SeasonNumber = cb_season.Text Then
                     If episode.EpisodeNumber <> "" Then
                         episode.viewed = True
-                        ' The row index is the episode number minus one. The season must be
-                        ' numbered from 1 with no gaps, or the index falls outside the list.
-                        ' Setting Checked here also raises ItemCheck.
-                        lv_episodes.Items(CInt(episode.EpisodeNumber) - 1).Checked = True
+                        ' The row is the one showing this episode number. Setting Checked here
+                        ' also raises ItemCheck.
+                        lv_episodes.FindItemWithText(episode.EpisodeNumber, False, 0, False).Checked = True
                     End If
                 End If
                 writeSerieToXml(serie)
@@ -687,7 +688,7 @@ Public Class frm_main
                     If episode.EpisodeNumber <> "" Then
                         episode.viewed = False
                         ' Same row-from-number rule as the watched button above.
-                        lv_episodes.Items(CInt(episode.EpisodeNumber) - 1).Checked = False
+                        lv_episodes.FindItemWithText(episode.EpisodeNumber, False, 0, False).Checked = False
                     End If
                 End If
                 writeSerieToXml(serie)
@@ -1161,7 +1162,7 @@ Public Class frm_main
             End If
             If serie.userLink1 <> "" Then
                 Try
-                    If serie.userLink1.Contains("http://") = False Then
+                    If (serie.userLink1.Contains("http://") Or serie.userLink1.Contains("https://")) = False Then
                         Process.Start("http://" & serie.userLink1)
                     Else
                         Process.Start(serie.userLink1)
@@ -1198,7 +1199,7 @@ Public Class frm_main
                 showError("Ups", 29)
             Else
                 If link <> "" Then
-                    serie.userLink1 = IIf(link.Contains("http://"), link, "http://" + link)
+                    serie.userLink1 = IIf(link.Contains("http://") Or link.Contains("https://"), link, "http://" + link)
                     writeSerieToXml(serie)
                 End If
             End If
@@ -1222,7 +1223,7 @@ Public Class frm_main
             End If
             If serie.userLink2 <> "" Then
                 Try
-                    If serie.userLink2.Contains("http://") = False Then
+                    If (serie.userLink2.Contains("http://") Or serie.userLink2.Contains("https://")) = False Then
                         Process.Start("http://" & serie.userLink2)
                     Else
                         Process.Start(serie.userLink2)
@@ -1259,7 +1260,7 @@ Public Class frm_main
                 showError("Ups", 29)
             Else
                 If link <> "" Then
-                    serie.userLink2 = IIf(link.Contains("http://"), link, "http://" + link)
+                    serie.userLink2 = IIf(link.Contains("http://") Or link.Contains("https://"), link, "http://" + link)
                     writeSerieToXml(serie)
                 End If
             End If
@@ -1283,7 +1284,7 @@ Public Class frm_main
             End If
             If serie.userLink3 <> "" Then
                 Try
-                    If serie.userLink3.Contains("http://") = False Then
+                    If (serie.userLink3.Contains("http://") Or serie.userLink3.Contains("https://")) = False Then
                         Process.Start("http://" & serie.userLink3)
                     Else
                         Process.Start(serie.userLink3)
@@ -1324,7 +1325,7 @@ Public Class frm_main
                 showError("Ups", 29)
             Else
                 If link <> "" Then
-                    serie.userLink3 = IIf(link.Contains("http://"), link, "http://" + link)
+                    serie.userLink3 = IIf(link.Contains("http://") Or link.Contains("https://"), link, "http://" + link)
                     writeSerieToXml(serie)
                 End If
             End If
@@ -1395,7 +1396,7 @@ Public Class frm_main
         mi_Link2.DropDownItems.Add(mi_lgo2)
         mi_Link2.DropDownItems.Add(mi_led2)
         ' Handlers are attached after Show, which returns at once.
-        ms_Links.Show(e.X, e.Y)
+        ms_Links.Show(lv_seriesName, e.Location)
         AddHandler mi_lgo0.Click, AddressOf ms_Link1_Go_Click
         AddHandler mi_led0.Click, AddressOf ms_Link1_Edit_Click
         AddHandler mi_lgo1.Click, AddressOf ms_Link2_Go_Click

@@ -406,7 +406,8 @@ Public Class loadManager
                     Try
 
                         Dim tryImage As New FileStream(Application.StartupPath & "\data\themes\error.jpg", FileMode.Open, FileAccess.Read)
-                        frm_main.pb_banner.Image = Image.FromStream(tryImage)
+                        ' Run on the window's thread, where frm_main is the window shown.
+                        Me.Invoke(New MethodInvoker(Sub() frm_main.pb_banner.Image = Image.FromStream(tryImage)))
                         tryImage.Close()
 
                         If System.IO.File.Exists(Application.StartupPath & "\data\series\" & seri.idSerie & "\" & seri.idSerie & ".jpg") = False Then
@@ -766,7 +767,7 @@ Public Class loadManager
 
         Catch ex As Exception
 
-            showError(ex.ToString, 1)
+            MsgBox(ex.ToString, MsgBoxStyle.Critical)
 
         End Try
 

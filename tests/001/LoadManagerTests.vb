@@ -47,6 +47,16 @@ Public Class LoadManagerTests
         Assert.Equal("True", Config(4))
         Assert.Equal(11, File.ReadAllLines(cfg).Length)
         Assert.Contains(" #ErrorID:1 #Excep:System.IndexOutOfRangeException", File.ReadAllText(Path.Combine(DataDir, "errorLog.txt")))
+        ' A log that cannot be opened is reported once, after the error itself.
+        File.Delete(Path.Combine(DataDir, "errorLog.txt"))
+        Directory.CreateDirectory(Path.Combine(DataDir, "errorLog.txt"))
+        Try
+            Gui.Run(Sub() loadManager.showError("Ups", 2))
+        Finally
+            Directory.Delete(Path.Combine(DataDir, "errorLog.txt"))
+        End Try
+        Assert.Equal(4, Gui.Messages.Count)
+        Assert.Equal(Lang(2), Gui.Messages(2))
     End Sub
 
     <Fact>

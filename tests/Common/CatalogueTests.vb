@@ -95,11 +95,14 @@ Public Class OfflineTests
         AddSerie("70001", "Harbour Lights", "1.1:2019-01-07:F", lastupdated:="1")
         StartProgram()
         Dim proxy = Net.WebRequest.DefaultWebProxy
-        Net.WebRequest.DefaultWebProxy = New Net.WebProxy("http://127.0.0.1:1")
         Try
+            ' The search first succeeds, then fails: the names of the first one are gone with its file.
             Gui.OnShow("form_addSeries", Sub(f)
                                              DirectCast(f, form_addSeries).tb_searchSerie.Text = "harbour"
                                              DirectCast(f, form_addSeries).bt_searchSerie.PerformClick()
+                                             Net.WebRequest.DefaultWebProxy = New Net.WebProxy("http://127.0.0.1:1")
+                                             DirectCast(f, form_addSeries).bt_searchSerie.PerformClick()
+                                             Assert.Empty(DirectCast(f, form_addSeries).lb_seriesName.Items)
                                              f.Close()
                                          End Sub)
             Gui.Run(Sub() Gui.Press(Forms.frm_main.pb_0))

@@ -56,11 +56,27 @@ Public Class LinkTests
         Assert.Equal({Lang(29)}, Gui.Messages)
         Gui.Run(Sub() Gui.DoubleClick(Forms.frm_main.lv_seriesName))
         Assert.True(WasOpened(opened))
+        ' A secure address is kept and opened as it was entered.
+        Dim secure = ExpectOpened("https://example.org/alpha")
+        Gui.OnShow("Link1", Sub(f)
+                                f.Controls.OfType(Of TextBox)().Single().Text = "https://example.org/alpha"
+                                f.DialogResult = DialogResult.OK
+                            End Sub)
+        Gui.Run(Sub()
+                    Gui.Press(Forms.frm_main.pb_6)
+                    DirectCast(Forms.frm_main.ms_Links.Items(0), ToolStripMenuItem).DropDownItems(1).PerformClick()
+                    Forms.frm_main.ms_Links.Close()
+                    Gui.DoubleClick(Forms.frm_main.lv_seriesName)
+                End Sub)
+        Assert.Equal("https://example.org/alpha", SavedSerie("1").Element("Series").Element("userLink1").Value)
+        Assert.True(WasOpened(secure))
     End Sub
 
     <Fact>
     Public Sub DetailsShowSpecialsAndBannersOfEachKind()
         AddSerie("70001", "Harbour Lights", "1.1:2019-01-07:F")
+        Dim record = Path.Combine(Stubs, "catalogue", "70001.xml")
+        File.WriteAllText(record, File.ReadAllText(record).Replace("<EpisodeNumber>2</EpisodeNumber>", "<EpisodeNumber></EpisodeNumber>"))
         StartProgram()
         Dim banner = "http://thetvdb.com/banners/seasons/70001-1.jpg"
         Dim opened = ExpectOpened(banner)
@@ -76,7 +92,7 @@ Public Class LinkTests
                     Assert.Contains(Lang(67) & ": 45 min;", details.rtb_abouts.Text)
                     Assert.Contains(Lang(68) & ": Coast TV;", details.rtb_abouts.Text)
                     Assert.Contains(Lang(71) & ": |Ann Rowe|Tom Hale|;", details.rtb_abouts.Text)
-                    Assert.Equal({"1|2019-12-20|Making the Harbour", "2|2020-12-24|Winter Special"}, Rows(details.lv_specials))
+                    Assert.Equal({"1|2019-12-20|Making the Harbour", Lang(72) & "|2020-12-24|Winter Special"}, Rows(details.lv_specials))
                     details.lv_specials.Items(1).Selected = True
                     Assert.Equal("A storm on Christmas Eve.", details.rtb_epOverview.Text)
                     Assert.Equal("http://thetvdb.com/banners/graphical/70001-g.jpg", details.pb_series.ImageLocation)

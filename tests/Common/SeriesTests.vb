@@ -59,8 +59,14 @@ Public Class SeriesTests
 
     <Fact>
     Public Sub CheckingEpisodesAndWholeSeasonsSavesTheFlags()
+        AddSerie("3", "Gamma", "4.3:2003-01-01:F 4.5:2003-01-15:F")
         Gui.Run(Sub()
                     Dim main = Forms.frm_main
+                    Forms.loadManager.reloadArray()
+                    SelectRow(main.lv_seriesName, "Gamma")
+                    main.cb_season.SelectedIndex = 0
+                    Gui.Press(main.pb_17)
+                    main.lv_episodes.Items(1).Checked = False
                     SelectRow(main.lv_seriesName, "Alpha")
                     main.cb_season.SelectedIndex = 0
                     main.lv_episodes.Items(1).Checked = True
@@ -74,6 +80,7 @@ Public Class SeriesTests
                     Gui.Press(main.pb_18)
                 End Sub)
         Assert.Equal("FFTT", Viewed("1"))
+        Assert.Equal("TF", Viewed("3"))
     End Sub
 
     <Fact>
