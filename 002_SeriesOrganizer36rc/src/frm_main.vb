@@ -247,6 +247,9 @@ Public Class frm_main
     Sub updateSeries()
         ' Set for every update, so the update timer does not start another one meanwhile.
         updating = True
+        ' The worker reaches the windows through the load window's Invoke, which needs its handle
+        ' before the worker starts.
+        Dim loadWindow As IntPtr = loadManager.Handle
         loadManager.bWorkwer_savingSerie.RunWorkerAsync()
         loadManager.lab_loadText.Text = readLineTextFile(Application.StartupPath & "\data\lang\" & readLineTextFile(Application.StartupPath & "\data\soConfig.cfg", 1) & ".txt", 32)
         loadManager.ShowDialog()

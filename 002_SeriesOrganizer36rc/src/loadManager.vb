@@ -344,7 +344,9 @@ Public Class loadManager
             Dim seri As New Serie
 
             Try
-                frm_updatedSeries.lb_updatedSeries.Items.Clear()
+                ' The updated-series window is reached on the window's thread, where it is the
+                ' instance the theme was applied to.
+                Me.Invoke(New MethodInvoker(Sub() frm_updatedSeries.lb_updatedSeries.Items.Clear()))
 
                 ' An exception in any iteration ends the whole loop. Series after the failing one
                 ' are not checked in that run.
@@ -380,7 +382,7 @@ Public Class loadManager
                                     ' Passing False keeps the archived state, user links and
                                     ' viewed flags of the local copy.
                                     saveSerie(avali.idSerie, False, avali)
-                                    frm_updatedSeries.lb_updatedSeries.Items.Add(avali.SeriesName)
+                                    Me.Invoke(New MethodInvoker(Sub() frm_updatedSeries.lb_updatedSeries.Items.Add(avali.SeriesName)))
                                     x = True
 
                                 Else
@@ -406,7 +408,7 @@ Public Class loadManager
                     Try
 
                         Dim tryImage As New FileStream(Application.StartupPath & "\data\themes\error.jpg", FileMode.Open, FileAccess.Read)
-                        ' Run on the window's thread, where frm_main is the window shown.
+                        ' Run on the window's thread too, where frm_main is the window shown.
                         Me.Invoke(New MethodInvoker(Sub() frm_main.pb_banner.Image = Image.FromStream(tryImage)))
                         tryImage.Close()
 
@@ -442,7 +444,7 @@ Public Class loadManager
 
             If (readLineTextFile(Application.StartupPath & "\data\soConfig.cfg", 5) = "True" = True) And x = True Then
 
-                Me.Invoke(New MethodInvoker(AddressOf My.Forms.frm_updatedSeries.ShowDialog))
+                Me.Invoke(New MethodInvoker(Sub() My.Forms.frm_updatedSeries.ShowDialog()))
 
 
             End If

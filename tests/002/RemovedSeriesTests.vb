@@ -12,6 +12,7 @@ Public Class RemovedSeriesTests
         gone.banner = "99.jpg"
         loadManager.writeSerieToXml(gone)
         AddSerie("70002", "The Glass Orchard", "1.1:2015-03-05:T", lastupdated:="1300000200")
+        SetConfig(9, CStr(Color.Teal.ToArgb()))
         StartProgram()
         Gui.Run(Sub()
                     SelectRow(Forms.frm_main.lv_seriesName, "Gone")
@@ -23,11 +24,13 @@ Public Class RemovedSeriesTests
         Assert.Equal({Lang(82)}, Gui.Messages)
         Assert.False(Directory.Exists(Path.Combine(DataDir, "series", "99")))
         Gui.Run(Sub() Assert.Equal({"The Glass Orchard"}, Listed()))
-        ' The set hour arriving while an update runs starts no second one.
+        ' The list of updated series shows in the theme's colours, and the set hour arriving while
+        ' an update runs starts no second one.
         SetConfig(7, "True;" & Format(Now, "%H"))
         Dim record = Path.Combine(Stubs, "catalogue", "70002.xml")
         File.WriteAllText(record, File.ReadAllText(record).Replace("1300000200", "1300000999"))
         Gui.OnShow("frm_updatedSeries", Sub(f)
+                                            Assert.Equal(Color.Teal.ToArgb(), f.BackColor.ToArgb())
                                             Gui.Raise(Forms.frm_main.tmr_update, "OnTick")
                                             DirectCast(f, frm_updatedSeries).Button1.PerformClick()
                                         End Sub)
