@@ -8,7 +8,7 @@ Public Class frm_markSeries
 
     Private Sub bt_ok_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bt_ok.Click
         Dim sNumber As Integer = frm_main.getLvIndex(frm_main.lv_seriesName)
-        If frm_main.lv_seriesName.Items(sNumber).Text <> "" And cmb_ep.Text <> "" Then
+        If sNumber <> -1 AndAlso frm_main.lv_seriesName.Items(sNumber).Text <> "" And cmb_ep.Text <> "" Then
             For Each serie As Serie In loadManager.seriesArray
                 If serie.SeriesName = frm_main.lv_seriesName.Items(sNumber).Text Then
 
@@ -36,8 +36,8 @@ Public Class frm_markSeries
             loadManager.reloadArray()
 
         Else
-            ' Shown when either no series name or no episode is chosen. The dialog still closes
-            ' below.
+            ' Shown when no series is selected or named, or no episode is chosen. The dialog
+            ' still closes below.
             loadManager.showError("Ups", 25)
         End If
         Close()

@@ -61,7 +61,7 @@ Public Class LoadManagerTests
 
     <Fact>
     Public Sub MarkUpToComparesSeasonsAsNumbersAndNeverClears()
-        AddSerie("1", "Long", "2.1:2001-01-01:F 2.2:2001-01-08:F 10.1:2010-01-01:F 10.2:2010-01-08:F 10.3:2010-01-15:T")
+        AddSerie("70002", "Long", "2.1:2001-01-01:F 2.2:2001-01-08:F 10.1:2010-01-01:F 10.2:2010-01-08:F 10.3:2010-01-15:T", lastupdated:="1300000200")
         StartProgram()
         Dim seasons As String() = Nothing
         Gui.OnShow("frm_markSeries", Sub(f)
@@ -76,6 +76,20 @@ Public Class LoadManagerTests
                     Gui.Press(Forms.frm_main.pb_13)
                 End Sub)
         Assert.Equal({"2", "10"}, seasons)
-        Assert.Equal("TTTFT", Viewed("1"))
+        Assert.Equal("TTTFT", Viewed("70002"))
+        ' The set hour's update reloads the list while the dialog is open, so OK finds no series.
+        SetConfig(7, "True;" & Format(Now, "%H"))
+        Gui.OnShow("frm_markSeries", Sub(f)
+                                         Gui.Raise(Forms.frm_main.tmr_update, "OnTick")
+                                         DirectCast(f, frm_markSeries).cmb_season.SelectedItem = "10"
+                                         DirectCast(f, frm_markSeries).cmb_ep.SelectedItem = "2"
+                                         DirectCast(f, frm_markSeries).bt_ok.PerformClick()
+                                     End Sub)
+        Gui.Run(Sub()
+                    SelectRow(Forms.frm_main.lv_seriesName, "Long")
+                    Gui.Press(Forms.frm_main.pb_13)
+                End Sub)
+        Assert.Equal({Lang(25)}, Gui.Messages)
+        Assert.Equal("TTTFT", Viewed("70002"))
     End Sub
 End Class
