@@ -38,10 +38,11 @@ Public Class LinkTests
         AddSerie("1", "Alpha", "1.1:2001-01-01:F")
         StartProgram()
         Dim opened = ExpectOpened("http://example.org/alpha")
-        Gui.OnShow("Link1", Sub(f)
-                                f.Controls.OfType(Of TextBox)().Single().Text = "example.org/alpha"
-                                f.DialogResult = DialogResult.OK
-                            End Sub)
+        Dim enterLink1 = Sub(text As String) Gui.OnShow("Link1", Sub(f)
+                                                                     f.Controls.OfType(Of TextBox)().Single().Text = text
+                                                                     f.DialogResult = DialogResult.OK
+                                                                 End Sub)
+        enterLink1("example.org/alpha")
         Gui.Run(Sub()
                     Dim main = Forms.frm_main
                     SelectRow(main.lv_seriesName, "Alpha")
@@ -58,10 +59,7 @@ Public Class LinkTests
         Assert.True(WasOpened(opened))
         ' A secure address is kept and opened as it was entered.
         Dim secure = ExpectOpened("https://example.org/alpha")
-        Gui.OnShow("Link1", Sub(f)
-                                f.Controls.OfType(Of TextBox)().Single().Text = "https://example.org/alpha"
-                                f.DialogResult = DialogResult.OK
-                            End Sub)
+        enterLink1("https://example.org/alpha")
         Gui.Run(Sub()
                     Gui.Press(Forms.frm_main.pb_6)
                     DirectCast(Forms.frm_main.ms_Links.Items(0), ToolStripMenuItem).DropDownItems(1).PerformClick()
