@@ -28,13 +28,13 @@ Public Class loadManager
         ' rebuilt unfiltered.
         frm_main.tb_filter.Clear()
 
-        If (frm_main.tb_filter.Text <> "") = False Then
+        If frm_main.tb_filter.Text = "" Then
 
             lab_loadText.Text = loadManager.readLineTextFile(Application.StartupPath & "\data\lang\" & loadManager.readLineTextFile(Application.StartupPath + "\data\soConfig.cfg", 1) & ".txt", 31)
             seriesArray.Clear()
             bWorker_updatingArray.RunWorkerAsync()
 
-            If (Me.Visible = False) = False Then
+            If Me.Visible Then
                 Me.Visible = False
             Else
                 ' Only this branch waits for the load. ShowDialog returns once the completion
@@ -50,17 +50,17 @@ Public Class loadManager
             frm_main.rtb_episodeOverview.Clear()
             frm_main.lv_episodes.Items.Clear()
 
-            For Each StatusAndLast As Serie In seriesArray
+            For Each serie As Serie In seriesArray
 
 
                 Dim lvItem As New ListViewItem
 
-                lvItem.Text = StatusAndLast.SeriesName
+                lvItem.Text = serie.SeriesName
 
                 ' Status "Ended" shows red, any other non-empty status green, and an empty status
                 ' uses SystemColors.Control.
-                If (StatusAndLast.Status = "") = False Then
-                    If (StatusAndLast.Status <> "Ended") = False Then
+                If serie.Status <> "" Then
+                    If serie.Status = "Ended" Then
                         lvItem.ForeColor = Color.Red
                     Else
                         lvItem.ForeColor = Color.Green
@@ -69,9 +69,9 @@ Public Class loadManager
                     lvItem.ForeColor = SystemColors.Control
                 End If
 
-                Dim lastseen As String = frm_main.lastSeen(StatusAndLast).ToString
+                Dim lastseen As String = frm_main.lastSeen(serie)
 
-                If (lastseen = "") = False Then
+                If lastseen <> "" Then
 
                     lvItem.SubItems.Add(lastseen)
 
@@ -79,9 +79,9 @@ Public Class loadManager
                     lvItem.SubItems.Add(readLineTextFile(Application.StartupPath & "\data\lang\" & readLineTextFile(Application.StartupPath & "\data\soConfig.cfg", 1) & ".txt", 83))
                 End If
 
-                Dim nextEpisode As String = frm_main.getNextEpisode(StatusAndLast).ToString
+                Dim nextEpisode As String = frm_main.getNextEpisode(serie)
 
-                If (nextEpisode = "") = False Then
+                If nextEpisode <> "" Then
                     lvItem.SubItems.Add(nextEpisode)
                 Else
                     lvItem.SubItems.Add(readLineTextFile(Application.StartupPath & "\data\lang\" & readLineTextFile(Application.StartupPath & "\data\soConfig.cfg", 1) & ".txt", 72))
@@ -90,23 +90,23 @@ Public Class loadManager
                 ' Orange overrides the status color when the next episode date matches today or
                 ' yesterday. Dashes are removed so it compares in the same form as replaceDate's
                 ' output.
-                If (((frm_main.replaceDate(DateAndTime.Now).ToString = frm_main.getNextEpisodeDateOnly(StatusAndLast).ToString.Replace("-", "")) = True) Or ((frm_main.replaceDate(DateAndTime.DateAdd(DateInterval.Day, -1, DateAndTime.Now)).ToString = frm_main.getNextEpisodeDateOnly(StatusAndLast).ToString.Replace("-", "")) = True)) = True Then
+                If frm_main.replaceDate(Now).ToString = frm_main.getNextEpisodeDateOnly(serie).Replace("-", "") Or frm_main.replaceDate(DateAdd(DateInterval.Day, -1, Now)).ToString = frm_main.getNextEpisodeDateOnly(serie).Replace("-", "") Then
 
                     lvItem.ForeColor = Color.Orange
 
                 End If
 
-                lvItem.SubItems.Add(StatusAndLast.Airs_DayOfWeek)
+                lvItem.SubItems.Add(serie.Airs_DayOfWeek)
 
                 ' An item is listed only when arquived is exactly "True" or "False" to match the
                 ' view. An empty value appears in neither view.
-                If ((frm_main.varSeeArq = True) And (StatusAndLast.arquived = "True")) = True Then
+                If frm_main.varSeeArq = True And serie.arquived = "True" Then
 
                     frm_main.lv_seriesName.Items.Add(lvItem)
 
                 End If
 
-                If ((frm_main.varSeeArq = False) And (StatusAndLast.arquived = "False")) = True Then
+                If frm_main.varSeeArq = False And serie.arquived = "False" Then
 
                     frm_main.lv_seriesName.Items.Add(lvItem)
 
@@ -122,7 +122,7 @@ Public Class loadManager
 
         ' Folder names are taken by cutting this many characters off each full directory path. A
         ' series file is expected at <folder>\<folder>.xml.
-        Dim pathSeries As Byte = (Application.StartupPath & "\data\series\").ToString.Length
+        Dim pathSeries As Byte = (Application.StartupPath & "\data\series\").Length
         Dim i As Integer = 0
         Dim directories As String() = Directory.GetDirectories(Application.StartupPath & "\data\series\")
 
@@ -135,92 +135,90 @@ Public Class loadManager
             bWorker_updatingArray.ReportProgress((i / directories.Count * 100))
 
             ' Folders without the matching XML file are skipped without any message.
-            If System.IO.File.Exists(dir.ToString & "\" & dir.Substring(pathSeries) & ".xml") = False Then
-
-            Else
+            If System.IO.File.Exists(dir & "\" & dir.Substring(pathSeries) & ".xml") Then
 
                 Dim UserSerie As New Serie
 
-                Dim reader As XmlReader = XmlReader.Create(dir.ToString & "\" & dir.Substring(pathSeries) & ".xml")
+                Dim reader As XmlReader = XmlReader.Create(dir & "\" & dir.Substring(pathSeries) & ".xml")
 
-                Dim studentElement As XElement = XElement.Load(reader)
-                With studentElement
-                    For Each Dados In studentElement.Elements
+                Dim xmlDoc As XElement = XElement.Load(reader)
+                With xmlDoc
+                    For Each Dados In xmlDoc.Elements
 
-                        If (Dados.Name.ToString = "Series") = True Then
+                        If Dados.Name.ToString = "Series" Then
 
                             ' Elements(...).Value gives the first matching child's value, or
                             ' Nothing when the element is absent. VB treats Nothing = "" as True,
                             ' so each If/Else below turns a missing element into an empty string.
                             UserSerie.idSerie = Dados.Elements("id").Value
 
-                            If (Dados.Elements("Airs_DayOfWeek").Value = "") = False Then
+                            If Dados.Elements("Airs_DayOfWeek").Value <> "" Then
                                 UserSerie.Airs_DayOfWeek = Dados.Elements("Airs_DayOfWeek").Value
                             Else
                                 UserSerie.Airs_DayOfWeek = ""
                             End If
 
-                            If (Dados.Elements("Airs_Time").Value = "") = False Then
+                            If Dados.Elements("Airs_Time").Value <> "" Then
                                 UserSerie.Airs_Time = Dados.Elements("Airs_Time").Value
                             Else
                                 UserSerie.Airs_Time = ""
                             End If
 
-                            If (Dados.Elements("Overview").Value = "") = False Then
+                            If Dados.Elements("Overview").Value <> "" Then
                                 UserSerie.Overview = Dados.Elements("Overview").Value
                             Else
                                 UserSerie.Overview = ""
                             End If
 
-                            If (Dados.Elements("SeriesName").Value = "") = False Then
+                            If Dados.Elements("SeriesName").Value <> "" Then
                                 UserSerie.SeriesName = Dados.Elements("SeriesName").Value
                             Else
                                 UserSerie.SeriesName = ""
                             End If
 
-                            If (Dados.Elements("Status").Value = "") = False Then
+                            If Dados.Elements("Status").Value <> "" Then
                                 UserSerie.Status = Dados.Elements("Status").Value
                             Else
                                 UserSerie.Status = ""
                             End If
 
-                            If (Dados.Elements("banner").Value = "") = False Then
+                            If Dados.Elements("banner").Value <> "" Then
                                 UserSerie.banner = Dados.Elements("banner").Value
                             Else
                                 UserSerie.banner = ""
                             End If
 
-                            If (Dados.Elements("lastupdated").Value = "") = False Then
+                            If Dados.Elements("lastupdated").Value <> "" Then
                                 UserSerie.lastupdated = Dados.Elements("lastupdated").Value
                             Else
                                 UserSerie.lastupdated = ""
                             End If
 
-                            If (Dados.Elements("IMDB_ID").Value = "") = False Then
+                            If Dados.Elements("IMDB_ID").Value <> "" Then
                                 UserSerie.IMDB_ID = Dados.Elements("IMDB_ID").Value
                             Else
                                 UserSerie.IMDB_ID = ""
                             End If
 
-                            If (Dados.Elements("arquived").Value = "") = False Then
+                            If Dados.Elements("arquived").Value <> "" Then
                                 UserSerie.arquived = Dados.Elements("arquived").Value
                             Else
                                 UserSerie.arquived = ""
                             End If
 
-                            If (Dados.Elements("userLink1").Value = "") = False Then
+                            If Dados.Elements("userLink1").Value <> "" Then
                                 UserSerie.userLink1 = Dados.Elements("userLink1").Value
                             Else
                                 UserSerie.userLink1 = ""
                             End If
 
-                            If (Dados.Elements("userLink2").Value = "") = False Then
+                            If Dados.Elements("userLink2").Value <> "" Then
                                 UserSerie.userLink2 = Dados.Elements("userLink2").Value
                             Else
                                 UserSerie.userLink2 = ""
                             End If
 
-                            If (Dados.Elements("userLink3").Value = "") = False Then
+                            If Dados.Elements("userLink3").Value <> "" Then
                                 UserSerie.userLink3 = Dados.Elements("userLink3").Value
                             Else
                                 UserSerie.userLink3 = ""
@@ -230,48 +228,48 @@ Public Class loadManager
 
                         ' Episodes whose SeasonNumber is "0" are never loaded, so they never reach
                         ' seriesArray.
-                        If (Dados.Name.ToString = "Episode" = True) And (Dados.Elements("SeasonNumber").Value <> "0" = True) Then
+                        If Dados.Name.ToString = "Episode" And Dados.Elements("SeasonNumber").Value <> "0" Then
                             Dim UserEpisode As New Episode
 
-                            If (Dados.Elements("EpisodeName").Value = "") = False Then
-                                UserEpisode.EpisodeName = Dados.Elements("EpisodeName").Value.ToString
+                            If Dados.Elements("EpisodeName").Value <> "" Then
+                                UserEpisode.EpisodeName = Dados.Elements("EpisodeName").Value
                             Else
                                 UserEpisode.EpisodeName = ""
                             End If
 
-                            If (Dados.Elements("EpisodeNumber").Value = "") = False Then
-                                UserEpisode.EpisodeNumber = Dados.Elements("EpisodeNumber").Value.ToString
+                            If Dados.Elements("EpisodeNumber").Value <> "" Then
+                                UserEpisode.EpisodeNumber = Dados.Elements("EpisodeNumber").Value
                             Else
                                 UserEpisode.EpisodeNumber = ""
                             End If
 
-                            If (Dados.Elements("FirstAired").Value = "") = False Then
-                                UserEpisode.FirstAired = Dados.Elements("FirstAired").Value.ToString
+                            If Dados.Elements("FirstAired").Value <> "" Then
+                                UserEpisode.FirstAired = Dados.Elements("FirstAired").Value
                             Else
                                 UserEpisode.FirstAired = ""
                             End If
 
-                            If (Dados.Elements("Overview").Value = "") = False Then
-                                UserEpisode.Overview = Dados.Elements("Overview").Value.ToString
+                            If Dados.Elements("Overview").Value <> "" Then
+                                UserEpisode.Overview = Dados.Elements("Overview").Value
                             Else
                                 UserEpisode.Overview = ""
                             End If
 
-                            If (Dados.Elements("SeasonNumber").Value = "") = False Then
-                                UserEpisode.SeasonNumber = Dados.Elements("SeasonNumber").Value.ToString
+                            If Dados.Elements("SeasonNumber").Value <> "" Then
+                                UserEpisode.SeasonNumber = Dados.Elements("SeasonNumber").Value
                             Else
                                 UserEpisode.SeasonNumber = ""
                             End If
 
-                            If (Dados.Elements("lastupdated").Value = "") = False Then
-                                UserEpisode.lastupdated = Dados.Elements("lastupdated").Value.ToString
+                            If Dados.Elements("lastupdated").Value <> "" Then
+                                UserEpisode.lastupdated = Dados.Elements("lastupdated").Value
                             Else
                                 UserEpisode.lastupdated = ""
                             End If
 
 
-                            If (Dados.Elements("viewed").Value = "") = False Then
-                                UserEpisode.viewed = Dados.Elements("viewed").Value.ToString
+                            If Dados.Elements("viewed").Value <> "" Then
+                                UserEpisode.viewed = Dados.Elements("viewed").Value
                             Else
                                 UserEpisode.viewed = ""
                             End If
@@ -309,11 +307,11 @@ Public Class loadManager
     End Sub
     Private Sub bWorker_updatingArray_RunWorkerCompleted(sender As Object, e As RunWorkerCompletedEventArgs) Handles bWorker_updatingArray.RunWorkerCompleted
 
-        If (e.Cancelled = True) Then
+        If e.Cancelled Then
 
             MsgBox(e.Error.Message)
 
-        ElseIf (Not (e.Error Is Nothing) = True) Then
+        ElseIf e.Error IsNot Nothing Then
 
             MsgBox(e.Error.Message)
 
@@ -329,17 +327,13 @@ Public Class loadManager
     End Sub
     Private Sub bWorkwer_savingSerie_DoWork(sender As Object, e As DoWorkEventArgs) Handles bWorkwer_savingSerie.DoWork
 
-        If (bWorkwer_savingSerie.CancellationPending = True) Then
+        If bWorkwer_savingSerie.CancellationPending Then
 
             e.Cancel = True
 
         Else
 
-            Dim x As Boolean = False
-            Dim seriesList As New ArrayList
-
-            ' seriesList refers to the same ArrayList as seriesArray, not a copy.
-            seriesList = seriesArray
+            Dim anyUpdated As Boolean = False
 
             Dim seri As New Serie
 
@@ -350,7 +344,7 @@ Public Class loadManager
 
                 ' An exception in any iteration ends the whole loop. Series after the failing one
                 ' are not checked in that run.
-                For Each avali As Serie In seriesList
+                For Each avali As Serie In seriesArray
 
                     ' In VB a local declared inside a loop without an initializer keeps its value
                     ' between iterations, so i counts 1, 2, 3 and so on across the series.
@@ -358,7 +352,7 @@ Public Class loadManager
 
                     i += 1
 
-                    bWorkwer_savingSerie.ReportProgress(i / seriesList.Count * 100)
+                    bWorkwer_savingSerie.ReportProgress(i / seriesArray.Count * 100)
 
                     seri = avali
 
@@ -367,25 +361,24 @@ Public Class loadManager
                     refreshURL.Timeout = 10000
                     Dim responseURL As HttpWebResponse = refreshURL.GetResponse
                     Dim reader As XmlReader = XmlReader.Create(responseURL.GetResponseStream)
-                    Dim studentElement As XElement = XElement.Load(reader)
+                    Dim xmlDoc As XElement = XElement.Load(reader)
 
-                    With studentElement
+                    With xmlDoc
 
-                        For Each Dados In studentElement.Elements
+                        For Each Dados In xmlDoc.Elements
 
-                            If (Dados.Name.ToString = "Series") = True Then
+                            If Dados.Name.ToString = "Series" Then
 
                                 ' A series is fetched again when the server copy has a newer
                                 ' lastupdated or the local copy has no Airs_Time. Both lastupdated
                                 ' values go through CInt, so they must be numeric strings.
-                                If (CInt(Dados.Elements("lastupdated").Value) > CInt(avali.lastupdated) Or avali.Airs_Time = "") = True Then
+                                If CInt(Dados.Elements("lastupdated").Value) > CInt(avali.lastupdated) Or avali.Airs_Time = "" Then
                                     ' Passing False keeps the archived state, user links and
                                     ' viewed flags of the local copy.
                                     saveSerie(avali.idSerie, False, avali)
                                     Me.Invoke(New MethodInvoker(Sub() frm_updatedSeries.lb_updatedSeries.Items.Add(avali.SeriesName)))
-                                    x = True
+                                    anyUpdated = True
 
-                                Else
                                 End If
 
                             End If
@@ -401,7 +394,7 @@ Public Class loadManager
             Catch ex As Exception
                 ' Cleanup only runs when the exception text contains this exact English message.
                 ' Any other failure shows error 2 and nothing is deleted.
-                If ex.ToString.Contains("System.Net.WebException: The remote server returned an error: (404) Not Found") = True Then
+                If ex.ToString.Contains("System.Net.WebException: The remote server returned an error: (404) Not Found") Then
                     ' seri is the last series the loop reached, so the series whose request failed
                     ' is the one removed from disk below.
                     showError(seri.SeriesName & seri.idSerie & ex.Message, 82)
@@ -412,19 +405,16 @@ Public Class loadManager
                         Me.Invoke(New MethodInvoker(Sub() frm_main.pb_banner.Image = Image.FromStream(tryImage)))
                         tryImage.Close()
 
-                        If System.IO.File.Exists(Application.StartupPath & "\data\series\" & seri.idSerie & "\" & seri.idSerie & ".jpg") = False Then
-                        Else
+                        If System.IO.File.Exists(Application.StartupPath & "\data\series\" & seri.idSerie & "\" & seri.idSerie & ".jpg") Then
                             System.IO.File.Delete(Application.StartupPath & "\data\series\" & seri.idSerie & "\" & seri.idSerie & ".jpg")
                         End If
 
 
-                        If System.IO.File.Exists(Application.StartupPath & "\data\series\" & seri.idSerie & "\" & seri.idSerie & ".xml") = False Then
-                        Else
+                        If System.IO.File.Exists(Application.StartupPath & "\data\series\" & seri.idSerie & "\" & seri.idSerie & ".xml") Then
                             System.IO.File.Delete(Application.StartupPath & "\data\series\" & seri.idSerie & "\" & seri.idSerie & ".xml")
                         End If
 
-                        If My.Computer.FileSystem.DirectoryExists(Application.StartupPath & "\data\series\" & seri.idSerie & "\") = False Then
-                        Else
+                        If My.Computer.FileSystem.DirectoryExists(Application.StartupPath & "\data\series\" & seri.idSerie & "\") Then
                             My.Computer.FileSystem.DeleteDirectory(Application.StartupPath & "\data\series\" & seri.idSerie & "\", FileIO.DeleteDirectoryOption.DeleteAllContents)
                         End If
 
@@ -442,7 +432,7 @@ Public Class loadManager
 
             End Try
 
-            If (readLineTextFile(Application.StartupPath & "\data\soConfig.cfg", 5) = "True" = True) And x = True Then
+            If readLineTextFile(Application.StartupPath & "\data\soConfig.cfg", 5) = "True" And anyUpdated Then
 
                 Me.Invoke(New MethodInvoker(Sub() My.Forms.frm_updatedSeries.ShowDialog()))
 
@@ -461,11 +451,11 @@ Public Class loadManager
     Private Sub bWorkwer_savingSerie_RunWorkerCompleted(sender As Object, e As RunWorkerCompletedEventArgs) Handles bWorkwer_savingSerie.RunWorkerCompleted
 
 
-        If (e.Cancelled = True) Then
+        If e.Cancelled Then
 
             MsgBox(e.Error.Message)
 
-        ElseIf (Not (e.Error Is Nothing) = True) Then
+        ElseIf e.Error IsNot Nothing Then
 
             MsgBox(e.Error.Message)
 
@@ -483,7 +473,7 @@ Public Class loadManager
 
         ' When adding a new series (save = True) over an existing file, error 22 is shown and
         ' nothing is written. Updates (save = False) always overwrite.
-        If (My.Computer.FileSystem.FileExists(Application.StartupPath & "\data\series\" & serieid & "\" & serieid & ".xml") And save = True) Then
+        If My.Computer.FileSystem.FileExists(Application.StartupPath & "\data\series\" & serieid & "\" & serieid & ".xml") And save = True Then
 
             showError("Ups", 22)
 
@@ -507,47 +497,47 @@ Public Class loadManager
 
                     Dim reader As XmlReader = XmlReader.Create("http://www.thetvdb.com/api/YOUR_API_KEY/series/" & serieid & "/all/en.xml")
 
-                    Dim studentElement As XElement = XElement.Load(reader)
-                    With studentElement
-                        For Each Dados In studentElement.Elements
+                    Dim xmlDoc As XElement = XElement.Load(reader)
+                    With xmlDoc
+                        For Each Dados In xmlDoc.Elements
 
-                            If (Dados.Name.ToString = "Series") = True Then
+                            If Dados.Name.ToString = "Series" Then
 
                                 ' The id comes from the parameter, not from the downloaded XML. It
                                 ' also names the folder and the files.
                                 UserSerie.idSerie = serieid
 
-                                If (Dados.Elements("Airs_DayOfWeek").Value = "") = False Then
+                                If Dados.Elements("Airs_DayOfWeek").Value <> "" Then
                                     UserSerie.Airs_DayOfWeek = Dados.Elements("Airs_DayOfWeek").Value
                                 Else
                                     UserSerie.Airs_DayOfWeek = ""
                                 End If
 
-                                If (Dados.Elements("Airs_Time").Value = "") = False Then
+                                If Dados.Elements("Airs_Time").Value <> "" Then
                                     UserSerie.Airs_Time = Dados.Elements("Airs_Time").Value
                                 Else
                                     UserSerie.Airs_Time = ""
                                 End If
 
-                                If (Dados.Elements("Overview").Value = "") = False Then
+                                If Dados.Elements("Overview").Value <> "" Then
                                     UserSerie.Overview = Dados.Elements("Overview").Value
                                 Else
                                     UserSerie.Overview = ""
                                 End If
 
-                                If (Dados.Elements("SeriesName").Value = "") = False Then
+                                If Dados.Elements("SeriesName").Value <> "" Then
                                     UserSerie.SeriesName = Dados.Elements("SeriesName").Value
                                 Else
                                     UserSerie.SeriesName = ""
                                 End If
 
-                                If (Dados.Elements("Status").Value = "") = False Then
+                                If Dados.Elements("Status").Value <> "" Then
                                     UserSerie.Status = Dados.Elements("Status").Value
                                 Else
                                     UserSerie.Status = ""
                                 End If
 
-                                If (Dados.Elements("banner").Value = "") = False Then
+                                If Dados.Elements("banner").Value <> "" Then
 
                                     ' A failed banner download only clears the banner field. The
                                     ' series is still saved.
@@ -564,13 +554,13 @@ Public Class loadManager
                                     UserSerie.banner = ""
                                 End If
 
-                                If (Dados.Elements("lastupdated").Value = "") = False Then
+                                If Dados.Elements("lastupdated").Value <> "" Then
                                     UserSerie.lastupdated = Dados.Elements("lastupdated").Value
                                 Else
                                     UserSerie.lastupdated = ""
                                 End If
 
-                                If (Dados.Elements("IMDB_ID").Value = "") = False Then
+                                If Dados.Elements("IMDB_ID").Value <> "" Then
                                     UserSerie.IMDB_ID = Dados.Elements("IMDB_ID").Value
                                 Else
                                     UserSerie.IMDB_ID = ""
@@ -596,41 +586,41 @@ Public Class loadManager
                             ' Season 0 entries are skipped here too, so the saved file never
                             ' contains them. Keep this filter the same as the one in the load
                             ' worker, because viewed flags are matched by list position.
-                            If (Dados.Name.ToString = "Episode" = True) And (Dados.Elements("SeasonNumber").Value <> "0" = True) Then
+                            If Dados.Name.ToString = "Episode" And Dados.Elements("SeasonNumber").Value <> "0" Then
                                 Dim UserEpisode As New Episode
 
-                                If (Dados.Elements("EpisodeName").Value = "") = False Then
-                                    UserEpisode.EpisodeName = Dados.Elements("EpisodeName").Value.ToString
+                                If Dados.Elements("EpisodeName").Value <> "" Then
+                                    UserEpisode.EpisodeName = Dados.Elements("EpisodeName").Value
                                 Else
                                     UserEpisode.EpisodeName = ""
                                 End If
 
-                                If (Dados.Elements("EpisodeNumber").Value = "") = False Then
-                                    UserEpisode.EpisodeNumber = Dados.Elements("EpisodeNumber").Value.ToString
+                                If Dados.Elements("EpisodeNumber").Value <> "" Then
+                                    UserEpisode.EpisodeNumber = Dados.Elements("EpisodeNumber").Value
                                 Else
                                     UserEpisode.EpisodeNumber = ""
                                 End If
 
-                                If (Dados.Elements("FirstAired").Value = "") = False Then
-                                    UserEpisode.FirstAired = Dados.Elements("FirstAired").Value.ToString
+                                If Dados.Elements("FirstAired").Value <> "" Then
+                                    UserEpisode.FirstAired = Dados.Elements("FirstAired").Value
                                 Else
                                     UserEpisode.FirstAired = ""
                                 End If
 
-                                If (Dados.Elements("Overview").Value = "") = False Then
-                                    UserEpisode.Overview = Dados.Elements("Overview").Value.ToString
+                                If Dados.Elements("Overview").Value <> "" Then
+                                    UserEpisode.Overview = Dados.Elements("Overview").Value
                                 Else
                                     UserEpisode.Overview = ""
                                 End If
 
-                                If (Dados.Elements("SeasonNumber").Value = "") = False Then
-                                    UserEpisode.SeasonNumber = Dados.Elements("SeasonNumber").Value.ToString
+                                If Dados.Elements("SeasonNumber").Value <> "" Then
+                                    UserEpisode.SeasonNumber = Dados.Elements("SeasonNumber").Value
                                 Else
                                     UserEpisode.SeasonNumber = ""
                                 End If
 
-                                If (Dados.Elements("lastupdated").Value = "") = False Then
-                                    UserEpisode.lastupdated = Dados.Elements("lastupdated").Value.ToString
+                                If Dados.Elements("lastupdated").Value <> "" Then
+                                    UserEpisode.lastupdated = Dados.Elements("lastupdated").Value
                                 Else
                                     UserEpisode.lastupdated = ""
                                 End If
@@ -638,7 +628,7 @@ Public Class loadManager
                                 If save = True Then
 
                                     ' New series start with every episode marked unseen.
-                                    UserEpisode.viewed = "False"
+                                    UserEpisode.viewed = False
 
                                 Else
 
@@ -648,7 +638,7 @@ Public Class loadManager
                                     ' indexes 0 to 9 keep their flags and 10 and 11 get none. An
                                     ' episode inserted earlier in the list shifts every later flag
                                     ' by one.
-                                    If (UserSerie.Episodes.Count >= serieToUpdate.Episodes.Count) = False Then
+                                    If UserSerie.Episodes.Count < serieToUpdate.Episodes.Count Then
 
                                         UserEpisode.viewed = serieToUpdate.Episodes.Item(UserSerie.Episodes.Count).viewed
 
@@ -707,11 +697,11 @@ Public Class loadManager
 
             Using reader As New StreamReader(path)
 
-                Do Until reader.EndOfStream = True
+                Do Until reader.EndOfStream
 
                     str = reader.ReadLine
 
-                    If (i = line = True) Then
+                    If i = line Then
 
                         Return str
 
@@ -781,16 +771,16 @@ Public Class loadManager
 
             ' Any existing file is deleted first, so a failed write leaves the series with no file
             ' at all.
-            If (System.IO.File.Exists(Application.StartupPath & "\data\series\" & serie.idSerie.ToString & "\" & serie.idSerie & ".xml") = False) = False Then
-                My.Computer.FileSystem.DeleteFile(Application.StartupPath & "\data\series\" & serie.idSerie.ToString & "\" & serie.idSerie & ".xml")
+            If System.IO.File.Exists(Application.StartupPath & "\data\series\" & serie.idSerie & "\" & serie.idSerie & ".xml") Then
+                My.Computer.FileSystem.DeleteFile(Application.StartupPath & "\data\series\" & serie.idSerie & "\" & serie.idSerie & ".xml")
             End If
 
-            Dim settings As XmlWriterSettings = New XmlWriterSettings
+            Dim settings As New XmlWriterSettings
             settings.Indent = True
 
             ' The folder must already exist. Otherwise Create throws, the error is caught below,
             ' and nothing is written.
-            Using writer As XmlWriter = XmlWriter.Create(Application.StartupPath & "\data\series\" & serie.idSerie.ToString & "\" & serie.idSerie & ".xml", settings)
+            Using writer As XmlWriter = XmlWriter.Create(Application.StartupPath & "\data\series\" & serie.idSerie & "\" & serie.idSerie & ".xml", settings)
 
                 ' The layout is a Data root with one Series element, then one Episode element per
                 ' episode. The load worker reads exactly these children of the root by name.
@@ -868,7 +858,7 @@ Public Class loadManager
     ''' </summary>
     Public Shared Sub loadTheme(ByVal theme As String)
 
-        If loadManager.readLineTextFile(Application.StartupPath + "\data\soConfig.cfg", 11) = ("False") = True Then
+        If loadManager.readLineTextFile(Application.StartupPath + "\data\soConfig.cfg", 11) = "False" Then
 
             frm_main.FormBorderStyle = FormBorderStyle.Fixed3D
             frm_options.FormBorderStyle = FormBorderStyle.FixedSingle
@@ -963,7 +953,7 @@ Public Class loadManager
 
         ' The widths are in the designer's units (6-pixel characters); the controls were scaled to
         ' the display's font, so the window is scaled the same way.
-        If loadManager.readLineTextFile(Application.StartupPath + "\data\soConfig.cfg", 4) = ("True") = True Then
+        If loadManager.readLineTextFile(Application.StartupPath + "\data\soConfig.cfg", 4) = "True" Then
 
             frm_main.Width = 1320 * frm_main.CurrentAutoScaleDimensions.Width / 6
             frm_main.seeExpanded = True
