@@ -13,7 +13,7 @@ Public Class frm_main
     ''' Tick counters for the two timers; both start at 1.
     ''' </summary>
     Dim notifyCount As Integer = 1
-    Dim notifyCount2 As Integer = 1
+    Dim updateCount As Integer = 1
     ''' <summary>
     ''' yyyyMMdd of the last alert and the last update, kept as text. "0" means none yet, and any
     ''' real date is larger.
@@ -93,7 +93,6 @@ Public Class frm_main
                 MsgBox(readLineTextFile(Application.StartupPath & "\data\lang\" & readLineTextFile(Application.StartupPath & "\data\soConfig.cfg", 1) & ".txt", 46), MsgBoxStyle.OkOnly Or MsgBoxStyle.Exclamation)
                 Application.Exit()
                 End
-                Exit Sub
             End If
         Catch
             ' Ignore exceptions.
@@ -136,16 +135,13 @@ Public Class frm_main
                     Dim FS As New System.IO.FileStream(Application.StartupPath & "\data\themes\error.jpg", System.IO.FileMode.Open, System.IO.FileAccess.Read)
                     pb_banner.Image = Image.FromStream(FS)
                     FS.Close()
-                    If System.IO.File.Exists(Application.StartupPath & "\data\series\" & serie.idSerie & "\" & serie.idSerie & ".jpg") = False Then
-                    Else
+                    If System.IO.File.Exists(Application.StartupPath & "\data\series\" & serie.idSerie & "\" & serie.idSerie & ".jpg") Then
                         System.IO.File.Delete(Application.StartupPath & "\data\series\" & serie.idSerie & "\" & serie.idSerie & ".jpg")
                     End If
-                    If System.IO.File.Exists(Application.StartupPath & "\data\series\" & serie.idSerie & "\" & serie.idSerie & ".xml") = False Then
-                    Else
+                    If System.IO.File.Exists(Application.StartupPath & "\data\series\" & serie.idSerie & "\" & serie.idSerie & ".xml") Then
                         System.IO.File.Delete(Application.StartupPath & "\data\series\" & serie.idSerie & "\" & serie.idSerie & ".xml")
                     End If
-                    If My.Computer.FileSystem.DirectoryExists(Application.StartupPath & "\data\series\" & serie.idSerie & "\") = False Then
-                    Else
+                    If My.Computer.FileSystem.DirectoryExists(Application.StartupPath & "\data\series\" & serie.idSerie & "\") Then
                         ' DeleteAllContents also removes anything else left in the folder.
                         My.Computer.FileSystem.DeleteDirectory(Application.StartupPath & "\data\series\" & serie.idSerie & "\", FileIO.DeleteDirectoryOption.DeleteAllContents)
 
@@ -208,7 +204,7 @@ Public Class frm_main
         If loadManager.seriesArray.Count <> 0 Then
             sender.size = New System.Drawing.Size(20, 20)
             ' Tomorrow's date, so "< tomorrow" below means aired today or earlier.
-            Dim actualDate As DateTime = DateAdd(DateInterval.Day, 1.0, Microsoft.VisualBasic.DateAndTime.Now)
+            Dim actualDate As DateTime = DateAdd(DateInterval.Day, 1, Now)
             frm_nextEpisodes.lv_nextEpisodes.Clear()
             ' Only active series are listed, and only their first unwatched episode is considered.
             ' Exit For stops after it whether or not it was listed, so a first unwatched episode
@@ -219,7 +215,7 @@ Public Class frm_main
                     Continue For
                 End If
                 For Each episode As Episode In serie.Episodes
-                    If episode.viewed = "False" Then
+                    If episode.viewed = False Then
                         If episode.FirstAired <> "" Then
                             If CInt(episode.FirstAired.Replace("-", "")) < replaceDate(actualDate) Then
                                 Dim lvi As ListViewItem = frm_nextEpisodes.lv_nextEpisodes.Items.Add(serie.SeriesName)
@@ -285,24 +281,24 @@ Public Class frm_main
             link3 = serie.userLink3
         Next
         ms_Links.Items.Clear()
-        Dim mi_impress As New ToolStripMenuItem("Link 1")
+        Dim mi_Link0 As New ToolStripMenuItem("Link 1")
         Dim mi_lgo As New ToolStripMenuItem(readLineTextFile(Application.StartupPath & "\data\lang\" & readLineTextFile(Application.StartupPath & "\data\soConfig.cfg", 1) & ".txt", 9) & " > " & link1)
         Dim mi_led As New ToolStripMenuItem(readLineTextFile(Application.StartupPath & "\data\lang\" & readLineTextFile(Application.StartupPath & "\data\soConfig.cfg", 1) & ".txt", 12))
-        ms_Links.Items.Add(mi_impress)
-        mi_impress.DropDownItems.Add(mi_lgo)
-        mi_impress.DropDownItems.Add(mi_led)
-        Dim mi_impress1 As New ToolStripMenuItem("Link 2")
+        ms_Links.Items.Add(mi_Link0)
+        mi_Link0.DropDownItems.Add(mi_lgo)
+        mi_Link0.DropDownItems.Add(mi_led)
+        Dim mi_Link1 As New ToolStripMenuItem("Link 2")
         Dim mi_lgo1 As New ToolStripMenuItem(readLineTextFile(Application.StartupPath & "\data\lang\" & readLineTextFile(Application.StartupPath & "\data\soConfig.cfg", 1) & ".txt", 10) & " > " & link2)
         Dim mi_led1 As New ToolStripMenuItem(readLineTextFile(Application.StartupPath & "\data\lang\" & readLineTextFile(Application.StartupPath & "\data\soConfig.cfg", 1) & ".txt", 13))
-        ms_Links.Items.Add(mi_impress1)
-        mi_impress1.DropDownItems.Add(mi_lgo1)
-        mi_impress1.DropDownItems.Add(mi_led1)
-        Dim mi_impress2 As New ToolStripMenuItem("Link 3")
+        ms_Links.Items.Add(mi_Link1)
+        mi_Link1.DropDownItems.Add(mi_lgo1)
+        mi_Link1.DropDownItems.Add(mi_led1)
+        Dim mi_Link2 As New ToolStripMenuItem("Link 3")
         Dim mi_lgo2 As New ToolStripMenuItem(readLineTextFile(Application.StartupPath & "\data\lang\" & readLineTextFile(Application.StartupPath & "\data\soConfig.cfg", 1) & ".txt", 11) & " > " & link3)
         Dim mi_led2 As New ToolStripMenuItem(readLineTextFile(Application.StartupPath & "\data\lang\" & readLineTextFile(Application.StartupPath & "\data\soConfig.cfg", 1) & ".txt", 14))
-        ms_Links.Items.Add(mi_impress2)
-        mi_impress2.DropDownItems.Add(mi_lgo2)
-        mi_impress2.DropDownItems.Add(mi_led2)
+        ms_Links.Items.Add(mi_Link2)
+        mi_Link2.DropDownItems.Add(mi_lgo2)
+        mi_Link2.DropDownItems.Add(mi_led2)
         ' ContextMenuStrip.Show(x, y) takes screen coordinates, so the form's location is added to
         ' the button's.
         ms_Links.Show(Me.Location.X + pb_6.Location.X + 30, Me.Location.Y + pb_6.Location.Y + 30)
@@ -342,7 +338,6 @@ Public Class frm_main
 
     Private Sub pb_8_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles pb_8.MouseDown
         MsgBox("Not yet available")
-        Exit Sub
 
     End Sub
 
@@ -353,7 +348,7 @@ Public Class frm_main
 
     Private Sub pb_10_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles pb_10.MouseDown
         sender.size = New System.Drawing.Size(20, 20)
-        SeriesOrganizer3._6rc.About.ShowDialog()
+        About.ShowDialog()
 
     End Sub
 
@@ -494,7 +489,7 @@ Public Class frm_main
             End If
             If serie.userLink1 <> "" Then
                 Try
-                    If (serie.userLink1.Contains("http://") Or serie.userLink1.Contains("https://")) = False Then
+                    If Not (serie.userLink1.Contains("http://") Or serie.userLink1.Contains("https://")) Then
                         Process.Start("http://" & serie.userLink1)
                     Else
                         Process.Start(serie.userLink1)
@@ -533,7 +528,7 @@ Public Class frm_main
                     lv_epItem.SubItems.Add(episode.EpisodeName)
                     lv_episodes.Items.Add(lv_epItem)
                     If episode.EpisodeNumber <> "" Then
-                        If episode.viewed = "True" Then
+                        If episode.viewed = True Then
                             lv_episodes.Items(lvepisodeIndex).Checked = True
                         Else
                             lv_episodes.Items(lvepisodeIndex).Checked = False
@@ -595,14 +590,14 @@ Public Class frm_main
         If varlvIndex = -1 Then
             Exit Sub
         End If
-        Dim serix As New Serie
+        Dim selectedSerie As New Serie
         For Each serie As Serie In loadManager.seriesArray
             If serie.SeriesName <> lv_seriesName.SelectedItems(0).Text Then
                 Continue For
             End If
-            serix = serie
+            selectedSerie = serie
         Next
-        For Each episode As Episode In serix.Episodes
+        For Each episode As Episode In selectedSerie.Episodes
             If episode.SeasonNumber <> cb_season.Text Then
                 Continue For
             End If
@@ -614,12 +609,12 @@ Public Class frm_main
                 Continue For
             End If
             If e.NewValue = CheckState.Checked Then
-                episode.viewed = "True"
+                episode.viewed = True
             Else
-                episode.viewed = "False"
+                episode.viewed = False
             End If
         Next
-        writeSerieToXml(serix)
+        writeSerieToXml(selectedSerie)
     End Sub
 
     Private Sub pb_16_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles pb_16.MouseDown
@@ -724,8 +719,8 @@ Public Class frm_main
                 Continue For
             End If
             For Each episode As Episode In serie.Episodes
-                If episode.viewed = "False" Then
-                    episode.viewed = "True"
+                If episode.viewed = False Then
+                    episode.viewed = True
                     Exit For
                 End If
             Next
@@ -826,8 +821,6 @@ Public Class frm_main
                     Exit Select
                 End If
                 lv_seriesName.Columns(3).Width = 90
-            Case Else
-                Exit Select
         End Select
     End Sub
 
@@ -852,8 +845,6 @@ Public Class frm_main
                     Exit Select
                 End If
                 lv_episodes.Columns(2).Width = 405
-            Case Else
-                Exit Select
         End Select
     End Sub
     ''' <summary>
@@ -862,7 +853,6 @@ Public Class frm_main
     ''' </summary>
     Public Function getLvIndex(ByVal lv) As Integer
         getLvIndex = -1
-        Dim nullListView As New ListView
         If lv.SelectedItems.Count > 0 Then
             getLvIndex = lv.selecteditems(0).index
             Return getLvIndex
@@ -876,19 +866,18 @@ Public Class frm_main
     ''' </summary>
     Public Function replaceDate(ByVal data As Date) As Integer
         '2012-10-10 -> 20121010
-        Dim varData As Date = data
         Dim texto As String
         ' In a format string "/" is the current culture's date separator, so it may come out as
         ' "-", "/" or ".". All three are stripped below so only digits remain.
-        texto = Format(varData, "yyyy/MM/dd")
-        If texto.Contains("-") = True Then
-            texto = texto.ToString.Replace("-", "")
+        texto = Format(data, "yyyy/MM/dd")
+        If texto.Contains("-") Then
+            texto = texto.Replace("-", "")
         End If
-        If texto.Contains("/") = True Then
-            texto = texto.ToString.Replace("/", "")
+        If texto.Contains("/") Then
+            texto = texto.Replace("/", "")
         End If
-        If texto.Contains(".") = True Then
-            texto = texto.ToString.Replace(".", "")
+        If texto.Contains(".") Then
+            texto = texto.Replace(".", "")
         End If
         ' The text is converted to Integer on return; eight digits stay well under
         ' Integer.MaxValue.
@@ -904,7 +893,7 @@ Public Class frm_main
             If episode.FirstAired = "" Then
                 Continue For
             End If
-            If replaceDate(Microsoft.VisualBasic.DateAndTime.Now) > CInt(episode.FirstAired.Replace("-", "")) And replaceDate(DateAdd(DateInterval.Day, -1.0, Microsoft.VisualBasic.DateAndTime.Now)) <> CInt(episode.FirstAired.Replace("-", "")) Then
+            If replaceDate(Now) > CInt(episode.FirstAired.Replace("-", "")) And replaceDate(DateAdd(DateInterval.Day, -1, Now)) <> CInt(episode.FirstAired.Replace("-", "")) Then
                 Continue For
             End If
             ' The first candidate without a number ends the search with "" instead of looking
@@ -926,7 +915,7 @@ Public Class frm_main
             If episode.FirstAired = "" Then
                 Continue For
             End If
-            If replaceDate(Microsoft.VisualBasic.DateAndTime.Now) <> CInt(episode.FirstAired.Replace("-", "")) And replaceDate(DateAdd(DateInterval.Day, -1.0, Microsoft.VisualBasic.DateAndTime.Now)) <> CInt(episode.FirstAired.Replace("-", "")) Then
+            If replaceDate(Now) <> CInt(episode.FirstAired.Replace("-", "")) And replaceDate(DateAdd(DateInterval.Day, -1, Now)) <> CInt(episode.FirstAired.Replace("-", "")) Then
                 Continue For
             End If
             Return episode.FirstAired
@@ -939,7 +928,7 @@ Public Class frm_main
     ''' no number, the result is "".
     ''' </summary>
     Public Function lastSeen(ByVal serie As Serie) As String
-        Dim lastep As New Episode
+        Dim lastep As Episode
 
         ' An empty episode list is treated as a broken file. The message appears each time the
         ' list is built, once per such series.
@@ -952,7 +941,7 @@ Public Class frm_main
             Return ""
         End If
         For Each episode As Episode In serie.Episodes
-            If episode.viewed = "False" Then
+            If episode.viewed = False Then
                 Return lastep.FirstAired & vbTab & "    s" & lastep.SeasonNumber & " e" & lastep.EpisodeNumber
             End If
             lastep = episode
@@ -967,8 +956,6 @@ Public Class frm_main
         If CType(sender.size, Size) = New Size(20, 20) Then
             Threading.Thread.Sleep(100)
             sender.size = New System.Drawing.Size(40, 40)
-        Else
-            Exit Sub
         End If
     End Sub
     ''' <summary>
@@ -978,8 +965,6 @@ Public Class frm_main
         If CType(sender.size, Size) = New Size(15, 15) Then
             Threading.Thread.Sleep(100)
             sender.size = New System.Drawing.Size(30, 30)
-        Else
-            Exit Sub
         End If
     End Sub
     ''' <summary>
@@ -989,8 +974,6 @@ Public Class frm_main
         If CType(sender.size, Size) = New Size(10, 10) Then
             Threading.Thread.Sleep(100)
             sender.size = New System.Drawing.Size(25, 25)
-        Else
-            Exit Sub
         End If
     End Sub
     Private Sub pb_19_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles pb_19.MouseUp
@@ -1002,8 +985,7 @@ Public Class frm_main
     ''' double-click and trayMenu0_Click undo this.
     ''' </summary>
     Private Sub frm_main_Resize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Resize
-        Dim senderForm As Form = sender
-        If senderForm.WindowState = FormWindowState.Minimized Then
+        If Me.WindowState = FormWindowState.Minimized Then
             Me.Visible = False
             Me.ShowInTaskbar = False
             tray_so.Visible = True
@@ -1023,14 +1005,14 @@ Public Class frm_main
             sender.Size = New Drawing.Size(20, 20)
             ' Same listing as pb_4_MouseDown: tomorrow as the bound, active series only, first
             ' unwatched episode only.
-            Dim actualDate As DateTime = DateAdd(DateInterval.Day, 1.0, Microsoft.VisualBasic.DateAndTime.Now)
+            Dim actualDate As DateTime = DateAdd(DateInterval.Day, 1, Now)
 
             For Each serie As Serie In loadManager.seriesArray
                 If serie.arquived <> "False" Then
                     Continue For
                 End If
                 For Each episode As Episode In serie.Episodes
-                    If episode.viewed = "False" Then
+                    If episode.viewed = False Then
                         If episode.FirstAired <> "" Then
                             If CInt(episode.FirstAired.Replace("-", "")) < frm_main.replaceDate(actualDate) Then
                                 Dim lvi As ListViewItem = frm_nextEpisodes.lv_nextEpisodes.Items.Add(serie.SeriesName)
@@ -1061,10 +1043,10 @@ Public Class frm_main
         If configList(0) <> "True" Or notifying = True Or updating = True Then
             Exit Sub
         End If
-        Dim semData As Integer = replaceDate(Microsoft.VisualBasic.DateAndTime.Now)
+        Dim today As Integer = replaceDate(Now)
         ' lastNotify holds the yyyyMMdd of the last alert, so nothing more happens until the date
         ' changes.
-        If semData <= CInt(lastNotify) Then
+        If today <= CInt(lastNotify) Then
             Exit Sub
         End If
         ' Ticks are counted up to 58 before the hour is first checked, so the first check comes
@@ -1077,43 +1059,40 @@ Public Class frm_main
         ' "%H" gives the hour 0–23 without a leading zero, e.g. "9", so the configured hour must
         ' be written the same way. At midnight actualHour becomes "24", which lets a configured
         ' "24" match hour 0.
-        Dim actualHour As String = Format(Microsoft.VisualBasic.DateAndTime.Now, "%H")
+        Dim actualHour As String = Format(Now, "%H")
         If actualHour = "0" Then
             actualHour = "24"
         Else
             actualHour = ""
         End If
-        If Format(Microsoft.VisualBasic.DateAndTime.Now, "%H").ToString <> configList(1).ToString And actualHour <> configList(1).ToString Then
+        If Format(Now, "%H") <> configList(1) And actualHour <> configList(1) Then
             Exit Sub
         End If
-        Dim aux As String = ""
+        Dim airingToday As String = ""
         For Each serie As Serie In loadManager.seriesArray
             For Each episode As Episode In serie.Episodes
                 If episode.FirstAired = "" Then
                     Continue For
                 End If
-                If CInt(episode.FirstAired.Replace("-", "")) = replaceDate(Microsoft.VisualBasic.DateAndTime.Now) Then
-                    aux += serie.SeriesName & Environment.NewLine
+                If CInt(episode.FirstAired.Replace("-", "")) = replaceDate(Now) Then
+                    airingToday += serie.SeriesName & Environment.NewLine
                     ' Exit For lists each series once, even when several of its episodes air
                     ' today.
                     Exit For
-                Else
-                    Continue For
                 End If
             Next
         Next
-        If aux = "" Then
-        Else
+        If airingToday <> "" Then
             ' The box is modal but the form's timers keep ticking while it is open. This flag
             ' makes both tick handlers return until it is closed.
             notifying = True
-            MsgBox(aux, MsgBoxStyle.Information, readLineTextFile(Application.StartupPath & "\data\lang\" & readLineTextFile(Application.StartupPath & "\data\soConfig.cfg", 1) & ".txt", 61))
+            MsgBox(airingToday, MsgBoxStyle.Information, readLineTextFile(Application.StartupPath & "\data\lang\" & readLineTextFile(Application.StartupPath & "\data\soConfig.cfg", 1) & ".txt", 61))
             notifying = False
         End If
         ' Reset and stamped even when nothing airs today, so the check counts as done for the day
         ' either way.
         notifyCount = 1
-        lastNotify = replaceDate(Microsoft.VisualBasic.DateAndTime.Now)
+        lastNotify = replaceDate(Now)
 
     End Sub
 
@@ -1123,24 +1102,24 @@ Public Class frm_main
             If configList(0) <> "True" Then
                 Exit Sub
             End If
-            Dim semData As Integer = replaceDate(Microsoft.VisualBasic.DateAndTime.Now)
+            Dim today As Integer = replaceDate(Now)
             ' lastUpdate works like lastNotify: at most one run per calendar day.
-            If semData <= CInt(lastUpdate) Then
+            If today <= CInt(lastUpdate) Then
                 Exit Sub
             End If
-            If notifyCount2 <> 1 Then
-                notifyCount2 += 1
+            If updateCount <> 1 Then
+                updateCount += 1
                 Exit Sub
             End If
-            If Format(Microsoft.VisualBasic.DateAndTime.Now, "%H").ToString <> configList(1).ToString Then
+            If Format(Now, "%H") <> configList(1) Then
                 Exit Sub
             End If
             ' updateSeries blocks in ShowDialog until the loading dialog closes. This keeps
             ' updating True for the whole update, so the alert timer stays out.
             updating = True
             updateSeries()
-            notifyCount2 = 1
-            lastUpdate = replaceDate(Microsoft.VisualBasic.DateAndTime.Now)
+            updateCount = 1
+            lastUpdate = replaceDate(Now)
             updating = False
         End If
     End Sub
@@ -1165,7 +1144,7 @@ Public Class frm_main
             End If
             If serie.userLink1 <> "" Then
                 Try
-                    If (serie.userLink1.Contains("http://") Or serie.userLink1.Contains("https://")) = False Then
+                    If Not (serie.userLink1.Contains("http://") Or serie.userLink1.Contains("https://")) Then
                         Process.Start("http://" & serie.userLink1)
                     Else
                         Process.Start(serie.userLink1)
@@ -1226,7 +1205,7 @@ Public Class frm_main
             End If
             If serie.userLink2 <> "" Then
                 Try
-                    If (serie.userLink2.Contains("http://") Or serie.userLink2.Contains("https://")) = False Then
+                    If Not (serie.userLink2.Contains("http://") Or serie.userLink2.Contains("https://")) Then
                         Process.Start("http://" & serie.userLink2)
                     Else
                         Process.Start(serie.userLink2)
@@ -1287,7 +1266,7 @@ Public Class frm_main
             End If
             If serie.userLink3 <> "" Then
                 Try
-                    If (serie.userLink3.Contains("http://") Or serie.userLink3.Contains("https://")) = False Then
+                    If Not (serie.userLink3.Contains("http://") Or serie.userLink3.Contains("https://")) Then
                         Process.Start("http://" & serie.userLink3)
                     Else
                         Process.Start(serie.userLink3)
@@ -1369,13 +1348,13 @@ Public Class frm_main
             selected = serie.SeriesName
         Next
 
-        Dim mi_impress As New ToolStripMenuItem(selected)
-        ms_Links.Items.Add(mi_impress)
-        Dim mi_impress1 As New ToolStripMenuItem("=======")
-        ms_Links.Items.Add(mi_impress1)
-        Dim mi_markALL As New ToolStripMenuItem(readLineTextFile(Application.StartupPath & "\data\lang\" & readLineTextFile(Application.StartupPath & "\data\soConfig.cfg", 1) & ".txt", 54))
-        ms_Links.Items.Add(mi_markALL)
-        AddHandler mi_markALL.Click, AddressOf ms_Inc_Click
+        Dim mi_title As New ToolStripMenuItem(selected)
+        ms_Links.Items.Add(mi_title)
+        Dim mi_separator As New ToolStripMenuItem("=======")
+        ms_Links.Items.Add(mi_separator)
+        Dim mi_markNext As New ToolStripMenuItem(readLineTextFile(Application.StartupPath & "\data\lang\" & readLineTextFile(Application.StartupPath & "\data\soConfig.cfg", 1) & ".txt", 54))
+        ms_Links.Items.Add(mi_markNext)
+        AddHandler mi_markNext.Click, AddressOf ms_Inc_Click
         Dim mi_markNumber As New ToolStripMenuItem(readLineTextFile(Application.StartupPath & "\data\lang\" & readLineTextFile(Application.StartupPath & "\data\soConfig.cfg", 1) & ".txt", 75))
         ms_Links.Items.Add(mi_markNumber)
         AddHandler mi_markNumber.Click, AddressOf ms_mark_Click
@@ -1428,8 +1407,8 @@ Public Class frm_main
                 Continue For
             End If
             For Each episode As Episode In serie.Episodes
-                If episode.viewed = "False" Then
-                    episode.viewed = "True"
+                If episode.viewed = False Then
+                    episode.viewed = True
                     Exit For
                 End If
             Next
