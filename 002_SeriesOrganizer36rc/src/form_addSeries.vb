@@ -30,22 +30,22 @@ Public Class form_addSeries
                     lb_seriesName.Items.Clear()
                 End If
                 Try
-                    Dim xmlFile As System.Net.WebClient = New System.Net.WebClient()
+                    Dim client As New WebClient()
 
-                    xmlFile.DownloadFile("http://thetvdb.com/api/GetSeries.php?seriesname=" + Uri.EscapeDataString(tb_searchSerie.Text), Application.StartupPath + "\data\searchTemp.xml")
+                    client.DownloadFile("http://thetvdb.com/api/GetSeries.php?seriesname=" + Uri.EscapeDataString(tb_searchSerie.Text), Application.StartupPath + "\data\searchTemp.xml")
 
                     Dim reader As XmlReader 'Cria uma instância de um objeto XMLReader para manipular o docunto XML
                     reader = XmlReader.Create(Application.StartupPath + "\data\searchTemp.xml")
 
                     ' Each child of the root is one result, listed by its SeriesName in file
                     ' order.
-                    Dim cats As XElement = XElement.Load(reader)
+                    Dim results As XElement = XElement.Load(reader)
 
                     lb_seriesName.Items.Clear()
-                    For Each x As XElement In cats.Elements
+                    For Each x As XElement In results.Elements
                         lb_seriesName.Items.Add(x.Elements("SeriesName").Value)
                     Next
-                    xmlFile.Dispose()
+                    client.Dispose()
                     reader.Close()
                 Catch ex As Exception
                     loadManager.showError(ex, 2)
@@ -64,14 +64,14 @@ Public Class form_addSeries
         Dim reader As XmlReader 'Cria uma instância de um objeto XMLReader para manipular o docunto XML
         reader = XmlReader.Create(Application.StartupPath + "\data\searchTemp.xml")
 
-        Dim cats As XElement = XElement.Load(reader)
+        Dim results As XElement = XElement.Load(reader)
 
 
-        For Each x As XElement In cats.Elements
-            If x.Elements("SeriesName").Value.ToString = lb_seriesName.Text Then
+        For Each x As XElement In results.Elements
+            If x.Elements("SeriesName").Value = lb_seriesName.Text Then
                 If x.Elements("banner").Value <> "" Then
                     Try
-                        pb_banner.ImageLocation = "http://thetvdb.com/banners/" + x.Elements("banner").Value.ToString
+                        pb_banner.ImageLocation = "http://thetvdb.com/banners/" + x.Elements("banner").Value
                     Catch ex As Exception
                         Dim bimage As New FileStream(Application.StartupPath + "\data\themes\error.jpg", FileMode.Open, FileAccess.Read)
                         pb_banner.Image = Image.FromStream(bimage)
@@ -113,7 +113,7 @@ Public Class form_addSeries
         Else
             MsgBox(loadManager.readLineTextFile(Application.StartupPath + "\data\lang\" + _
                          loadManager.readLineTextFile(Application.StartupPath + "\data\soConfig.cfg", 1) _
-                         + ".txt", 25), 64, "Error")
+                         + ".txt", 25), MsgBoxStyle.Information, "Error")
         End If
         ' Runs in both branches.
         loadManager.reloadArray()
@@ -146,8 +146,8 @@ Public Class form_addSeries
         rtb_overview.Text = ""
         lab_firstAired.Text = ""
 
-        Dim barra As New FileStream(Application.StartupPath + "\data\themes\error.jpg", FileMode.Open, FileAccess.Read)
-        pb_banner.Image = Image.FromStream(barra)
-        barra.Close()
+        Dim fs As New FileStream(Application.StartupPath + "\data\themes\error.jpg", FileMode.Open, FileAccess.Read)
+        pb_banner.Image = Image.FromStream(fs)
+        fs.Close()
     End Sub
 End Class

@@ -39,7 +39,7 @@ Public Class frm_Others
         eps.Clear()
         Try
             lv_specials.Items.Clear()
-            Dim aver As String = ""
+            Dim aboutSerie As String = ""
             ' Any network or XML failure in this block jumps to the Catch. Lists filled before the
             ' failure keep their partial contents.
             Dim thetvdb As XmlReader = XmlReader.Create("http://www.thetvdb.com/api/YOUR_API_KEY/series/" & idserie & "/all/en.xml")
@@ -48,38 +48,38 @@ Public Class frm_Others
             For Each serie As XElement In series.Elements
                 If serie.Name.ToString() = "Series" Then
                     If serie.Elements("Runtime").Value = "" Then
-                        aver = readLineTextFile(Application.StartupPath & "\data\lang\" & readLineTextFile(Application.StartupPath & "\data\soConfig.cfg", 1) & ".txt", 67) & ": " & readLineTextFile(Application.StartupPath & "\data\lang\" & readLineTextFile(Application.StartupPath & "\data\soConfig.cfg", 1) & ".txt", 72) & ";  " & vbCrLf
+                        aboutSerie = readLineTextFile(Application.StartupPath & "\data\lang\" & readLineTextFile(Application.StartupPath & "\data\soConfig.cfg", 1) & ".txt", 67) & ": " & readLineTextFile(Application.StartupPath & "\data\lang\" & readLineTextFile(Application.StartupPath & "\data\soConfig.cfg", 1) & ".txt", 72) & ";  " & vbCrLf
                     Else
-                        aver = readLineTextFile(Application.StartupPath & "\data\lang\" & readLineTextFile(Application.StartupPath & "\data\soConfig.cfg", 1) & ".txt", 67) & ": " & serie.Elements("Runtime").Value & " min;  " & vbCrLf
+                        aboutSerie = readLineTextFile(Application.StartupPath & "\data\lang\" & readLineTextFile(Application.StartupPath & "\data\soConfig.cfg", 1) & ".txt", 67) & ": " & serie.Elements("Runtime").Value & " min;  " & vbCrLf
                     End If
 
                     If serie.Elements("Network").Value = "" Then
-                        aver &= readLineTextFile(Application.StartupPath & "\data\lang\" & readLineTextFile(Application.StartupPath & "\data\soConfig.cfg", 1) & ".txt", 68) & ": " & readLineTextFile(Application.StartupPath & "\data\lang\" & readLineTextFile(Application.StartupPath & "\data\soConfig.cfg", 1) & ".txt", 72) & ";  " & vbCrLf
+                        aboutSerie &= readLineTextFile(Application.StartupPath & "\data\lang\" & readLineTextFile(Application.StartupPath & "\data\soConfig.cfg", 1) & ".txt", 68) & ": " & readLineTextFile(Application.StartupPath & "\data\lang\" & readLineTextFile(Application.StartupPath & "\data\soConfig.cfg", 1) & ".txt", 72) & ";  " & vbCrLf
                     Else
-                        aver &= readLineTextFile(Application.StartupPath & "\data\lang\" & readLineTextFile(Application.StartupPath & "\data\soConfig.cfg", 1) & ".txt", 68) & ": " & serie.Elements("Network").Value & ";  " & vbCrLf
+                        aboutSerie &= readLineTextFile(Application.StartupPath & "\data\lang\" & readLineTextFile(Application.StartupPath & "\data\soConfig.cfg", 1) & ".txt", 68) & ": " & serie.Elements("Network").Value & ";  " & vbCrLf
                     End If
 
                     If serie.Elements("Genre").Value = "" Then
-                        aver &= readLineTextFile(Application.StartupPath & "\data\lang\" & readLineTextFile(Application.StartupPath & "\data\soConfig.cfg", 1) & ".txt", 69) & ": " & readLineTextFile(Application.StartupPath & "\data\lang\" & readLineTextFile(Application.StartupPath & "\data\soConfig.cfg", 1) & ".txt", 72) & ";  " & vbCrLf
+                        aboutSerie &= readLineTextFile(Application.StartupPath & "\data\lang\" & readLineTextFile(Application.StartupPath & "\data\soConfig.cfg", 1) & ".txt", 69) & ": " & readLineTextFile(Application.StartupPath & "\data\lang\" & readLineTextFile(Application.StartupPath & "\data\soConfig.cfg", 1) & ".txt", 72) & ";  " & vbCrLf
                     Else
-                        aver &= readLineTextFile(Application.StartupPath & "\data\lang\" & readLineTextFile(Application.StartupPath & "\data\soConfig.cfg", 1) & ".txt", 69) & ": " & serie.Elements("Genre").Value & ";  " & vbCrLf
+                        aboutSerie &= readLineTextFile(Application.StartupPath & "\data\lang\" & readLineTextFile(Application.StartupPath & "\data\soConfig.cfg", 1) & ".txt", 69) & ": " & serie.Elements("Genre").Value & ";  " & vbCrLf
                     End If
 
                     If serie.Elements("Rating").Value = "" Then
-                        aver &= readLineTextFile(Application.StartupPath & "\data\lang\" & readLineTextFile(Application.StartupPath & "\data\soConfig.cfg", 1) & ".txt", 70) & ": " & readLineTextFile(Application.StartupPath & "\data\lang\" & readLineTextFile(Application.StartupPath & "\data\soConfig.cfg", 1) & ".txt", 72) & ";  " & vbCrLf
+                        aboutSerie &= readLineTextFile(Application.StartupPath & "\data\lang\" & readLineTextFile(Application.StartupPath & "\data\soConfig.cfg", 1) & ".txt", 70) & ": " & readLineTextFile(Application.StartupPath & "\data\lang\" & readLineTextFile(Application.StartupPath & "\data\soConfig.cfg", 1) & ".txt", 72) & ";  " & vbCrLf
                     Else
-                        aver &= readLineTextFile(Application.StartupPath & "\data\lang\" & readLineTextFile(Application.StartupPath & "\data\soConfig.cfg", 1) & ".txt", 70) & ": " & serie.Elements("Rating").Value & ";  " & vbCrLf
+                        aboutSerie &= readLineTextFile(Application.StartupPath & "\data\lang\" & readLineTextFile(Application.StartupPath & "\data\soConfig.cfg", 1) & ".txt", 70) & ": " & serie.Elements("Rating").Value & ";  " & vbCrLf
                     End If
 
                     If serie.Elements("Actors").Value = "" Then
-                        aver &= readLineTextFile(Application.StartupPath & "\data\lang\" & readLineTextFile(Application.StartupPath & "\data\soConfig.cfg", 1) & ".txt", 71) & ": " & readLineTextFile(Application.StartupPath & "\data\lang\" & readLineTextFile(Application.StartupPath & "\data\soConfig.cfg", 1) & ".txt", 72) & ";  " & vbCrLf
+                        aboutSerie &= readLineTextFile(Application.StartupPath & "\data\lang\" & readLineTextFile(Application.StartupPath & "\data\soConfig.cfg", 1) & ".txt", 71) & ": " & readLineTextFile(Application.StartupPath & "\data\lang\" & readLineTextFile(Application.StartupPath & "\data\soConfig.cfg", 1) & ".txt", 72) & ";  " & vbCrLf
                     Else
-                        aver &= readLineTextFile(Application.StartupPath & "\data\lang\" & readLineTextFile(Application.StartupPath & "\data\soConfig.cfg", 1) & ".txt", 71) & ": " & serie.Elements("Actors").Value & ";  " & vbCrLf
+                        aboutSerie &= readLineTextFile(Application.StartupPath & "\data\lang\" & readLineTextFile(Application.StartupPath & "\data\soConfig.cfg", 1) & ".txt", 71) & ": " & serie.Elements("Actors").Value & ";  " & vbCrLf
                     End If
                 End If
 
                 rtb_abouts.Clear()
-                rtb_abouts.Text = aver
+                rtb_abouts.Text = aboutSerie
                 Dim se As New serieExtra
                 ' Only episodes whose season number is "0" are kept, so the list holds specials
                 ' only. For elements without a SeasonNumber tag, Value is Nothing, which never
@@ -174,8 +174,6 @@ Public Class frm_Others
         End Try
     End Sub
 
-#Region "Backup"
-
 #Region "Special"
     ''' <summary>
     ''' One special episode as read from the feed. Text fields hold the language placeholder when
@@ -193,9 +191,9 @@ Public Class frm_Others
             rtb_epOverview.Clear()
             ' The match is by episode name, not by row. If two specials share a name, the overview
             ' of the last match is shown.
-            For Each status In eps
-                If status.epName = lv_specials.SelectedItems(0).SubItems(2).Text Then
-                    rtb_epOverview.Text = status.Overview
+            For Each special In eps
+                If special.epName = lv_specials.SelectedItems(0).SubItems(2).Text Then
+                    rtb_epOverview.Text = special.Overview
                 End If
             Next
         End If
@@ -333,5 +331,4 @@ Public Class frm_Others
         End Try
     End Sub
 
-#End Region
 End Class

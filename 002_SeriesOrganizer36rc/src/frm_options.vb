@@ -147,16 +147,16 @@ Public Class frm_options
     Private Sub bt_backColor_Click(sender As Object, e As EventArgs) Handles bt_backColor.Click
         cd_themeForms.Color = System.Drawing.Color.FromArgb(CInt(loadManager.readLineTextFile(Application.StartupPath + "\data\soConfig.cfg", 9)))
         If cd_themeForms.ShowDialog <> DialogResult.Cancel Then
-            Call loadManager.writeLineTextFile(Application.StartupPath + "\data\soConfig.cfg", 9, CStr(cd_themeForms.Color.ToArgb()))
-            Call loadManager.loadTheme(CStr(cb_theme.SelectedItem))
+            loadManager.writeLineTextFile(Application.StartupPath + "\data\soConfig.cfg", 9, cd_themeForms.Color.ToArgb())
+            loadManager.loadTheme(cb_theme.SelectedItem)
         End If
     End Sub
 
     Private Sub bt_fontColor_Click(sender As Object, e As EventArgs) Handles bt_fontColor.Click
         cd_themeFont.Color = System.Drawing.Color.FromArgb(CInt(loadManager.readLineTextFile(Application.StartupPath + "\data\soConfig.cfg", 10)))
         If cd_themeFont.ShowDialog <> DialogResult.Cancel Then
-            Call loadManager.writeLineTextFile(Application.StartupPath + "\data\soConfig.cfg", 10, CStr(cd_themeFont.Color.ToArgb()))
-            Call loadManager.loadTheme(CStr(cb_theme.SelectedItem))
+            loadManager.writeLineTextFile(Application.StartupPath + "\data\soConfig.cfg", 10, cd_themeFont.Color.ToArgb())
+            loadManager.loadTheme(cb_theme.SelectedItem)
         End If
     End Sub
 
@@ -164,10 +164,10 @@ Public Class frm_options
         ' The defaults are the system Control and WindowText colours, stored in the same ARGB
         ' form.
         Dim defaultColor As Color = Color.FromKnownColor(KnownColor.Control)
-        loadManager.writeLineTextFile(Application.StartupPath + "\data\soConfig.cfg", 9, CStr(defaultColor.ToArgb))
+        loadManager.writeLineTextFile(Application.StartupPath + "\data\soConfig.cfg", 9, defaultColor.ToArgb)
         defaultColor = Color.FromKnownColor(KnownColor.WindowText)
-        loadManager.writeLineTextFile(Application.StartupPath + "\data\soConfig.cfg", 10, CStr(defaultColor.ToArgb))
-        Call loadManager.loadTheme(CStr(cb_theme.SelectedItem))
+        loadManager.writeLineTextFile(Application.StartupPath + "\data\soConfig.cfg", 10, defaultColor.ToArgb)
+        loadManager.loadTheme(cb_theme.SelectedItem)
     End Sub
 
     Private Sub bt_ok_Click(sender As Object, e As EventArgs) Handles bt_ok.Click
@@ -200,12 +200,11 @@ Public Class frm_options
 
     Private Sub bt_ckUpdates_Click(sender As Object, e As EventArgs) Handles bt_ckUpdates.Click
         Try
-            Dim versao As Integer
-            versao = 362
+            Dim versao As Integer = 362
 
             Dim link As String = "http://seriesorganizer.example/lastversion.txt"
-            Dim Client As WebClient = New WebClient()
-            Dim meuStream As StreamReader = New StreamReader(Client.OpenRead(link))
+            Dim Client As New WebClient()
+            Dim meuStream As New StreamReader(Client.OpenRead(link))
             Dim conteudo As String = meuStream.ReadToEnd()
             meuStream.Close()
 
