@@ -28,8 +28,8 @@ Public Class form_addSeries
                     ' search lists nothing.
                     Me.lb_seriesName.Items.Clear()                                                                                                                                ' LIMPA A TEMPLATE PARA INCLUSÃO NA M.E.
                     ' Each child of the root is one series record, added in file order.
-                    For Each book As XElement In xmlDoc.Elements()                                                                                                      ' PARA TODO O ELEMENTO XML, INSERE COMO ITEM O NOME DA SÉRIE.
-                        Me.lb_seriesName.Items.Add(book.<SeriesName>.Value)
+                    For Each result As XElement In xmlDoc.Elements()                                                                                                      ' PARA TODO O ELEMENTO XML, INSERE COMO ITEM O NOME DA SÉRIE.
+                        Me.lb_seriesName.Items.Add(result.<SeriesName>.Value)
                     Next
                     ds.Dispose()                                                                                                                                                                                                                    ' LIMPA ESPAÇO OCUPADO POR WEBCLIENT NA MEMÓRIA.
                     reader.Close()                                                                                                                                                                                               ' FECHA DOCUMENTO XML.
@@ -51,36 +51,36 @@ Public Class form_addSeries
     Private Sub lb_seriesName_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lb_seriesName.SelectedIndexChanged
         Dim reader As XmlReader = XmlReader.Create(Application.StartupPath & "\data\searchTemp.xml")                                                                          ' DEFINE READER: INSTÂNCIA XML.
         Dim xmlDoc As XElement = XElement.Load(reader)                                                                                                                                      ' DEFINE XML: FICHEIRO XML A SER LIDO.
-        For Each book As XElement In xmlDoc.Elements()
+        For Each result As XElement In xmlDoc.Elements()
             ' Matching is by name alone; if two results share a name, the last one's details win.
-            If book.<SeriesName>.Value.ToString = lb_seriesName.Text Then                                                                                        ' SE O NOME DA SÉRIE SELECIONADO É IGUAL AO SELECIONADO NA LISTBOX.
-                If book.<banner>.Value <> "" Then                                                                                                                                          ' SE A SÉRIE TIVER UMA BANNER NA BASE DE DADOS.
+            If result.<SeriesName>.Value = lb_seriesName.Text Then                                                                                        ' SE O NOME DA SÉRIE SELECIONADO É IGUAL AO SELECIONADO NA LISTBOX.
+                If result.<banner>.Value <> "" Then                                                                                                                                          ' SE A SÉRIE TIVER UMA BANNER NA BASE DE DADOS.
                     ' The banner value is a relative path joined to the banners base address.
-                    Me.pb_banner.ImageLocation = "http://thetvdb.com/banners/" & book.<banner>.Value.ToString                                        ' MEDIANTE UM DESCARREGAMENTO, DEFINE PBACKGROUND A BACKGROUND.
+                    Me.pb_banner.ImageLocation = "http://thetvdb.com/banners/" & result.<banner>.Value                                        ' MEDIANTE UM DESCARREGAMENTO, DEFINE PBACKGROUND A BACKGROUND.
                 Else                                                                                                                                                                                                                                            ' CASO NÃO TENHA BACKGROUND.
                     Dim fs As New FileStream(Application.StartupPath & "\data\themes\error.jpg", FileMode.Open, FileAccess.Read)                      ' ERROR IMAGE.
                     Me.pb_banner.Image = Image.FromStream(fs)
                     fs.Close()
                 End If
                 ' An empty IMDB_ID empties link, so no earlier series' page opens.
-                If book.<IMDB_ID>.Value <> "" Then
-                    Me.link = book.<IMDB_ID>.Value
+                If result.<IMDB_ID>.Value <> "" Then
+                    Me.link = result.<IMDB_ID>.Value
                 Else
                     Me.link = ""
                 End If
-                If book.<Overview>.Value <> "" Then                                                                                                                                          ' SE TIVER INFORMAÇÃO NO OVERVIEW.
-                    Me.rtb_overview.Text = book.<Overview>.Value                                                                                                                        ' DEFINE RICHTEXTBOX OVERVIEW
+                If result.<Overview>.Value <> "" Then                                                                                                                                          ' SE TIVER INFORMAÇÃO NO OVERVIEW.
+                    Me.rtb_overview.Text = result.<Overview>.Value                                                                                                                        ' DEFINE RICHTEXTBOX OVERVIEW
                 Else                                                                                                                                                                                                                                            ' CASO CONTRÁRIO.
                     Me.rtb_overview.Text = ""                                                                                                                                                                                 ' ESPAÇO EM BRANCO
                 End If
-                If book.<FirstAired>.Value <> "" Then                                                                                                                              ' CASO TENHA Data de Primeira Emissão.
-                    Me.lab_firstAired.Text = loadManager.readLineTextFile(Application.StartupPath & "\data\lang\" & loadManager.readLineTextFile(Application.StartupPath & "\data\soConfig.cfg", 1) & ".txt", 18) & book.<FirstAired>.Value
+                If result.<FirstAired>.Value <> "" Then                                                                                                                              ' CASO TENHA Data de Primeira Emissão.
+                    Me.lab_firstAired.Text = loadManager.readLineTextFile(Application.StartupPath & "\data\lang\" & loadManager.readLineTextFile(Application.StartupPath & "\data\soConfig.cfg", 1) & ".txt", 18) & result.<FirstAired>.Value
                 Else                                                                                                                                                                                                                                               ' CASO CONTRÁRIO
                     ' Entry 21 is used instead, with the empty date appended.
-                    Me.lab_firstAired.Text = loadManager.readLineTextFile(Application.StartupPath & "\data\lang\" & loadManager.readLineTextFile(Application.StartupPath & "\data\soConfig.cfg", 1) & ".txt", 21) & book.<FirstAired>.Value
+                    Me.lab_firstAired.Text = loadManager.readLineTextFile(Application.StartupPath & "\data\lang\" & loadManager.readLineTextFile(Application.StartupPath & "\data\soConfig.cfg", 1) & ".txt", 21) & result.<FirstAired>.Value
                 End If
                 ' The id is kept as text and only converted when the series is added.
-                Me.serieid = book.<seriesid>.Value
+                Me.serieid = result.<seriesid>.Value
             End If
         Next
         reader.Close()                                                                                                                                                                                                  ' CLOSE READER

@@ -233,15 +233,13 @@ Public Class frm_main
     ''' newer than the stored one, or when its Airs_Time is still empty.
     ''' </summary>
     Sub updateSeries()
-        Dim lg As Boolean = False
-        Dim teste As New ArrayList()
-        teste = loadManager.seriesArray
+        Dim anyUpdated As Boolean = False
 
         ' One Try covers the whole loop, so a failure on one series stops the remaining ones from
         ' being checked. reloadArray still runs afterwards.
         Try
             frm_updatedSeries.lb_updatedSeries.Items.Clear()
-            For Each tvSerie As Serie In teste
+            For Each tvSerie As Serie In loadManager.seriesArray
                 ' One request is made per followed series, archived ones included.
                 Dim reader As System.Xml.XmlReader = System.Xml.XmlReader.Create("http://www.thetvdb.com/api/YOUR_API_KEY/series/" & tvSerie.idSerie & "/all" & "/en.xml")
                 Dim xmlDoc As XElement = XElement.Load(reader)
@@ -252,7 +250,7 @@ Public Class frm_main
                         If CInt(node.Elements("lastupdated").Value) > CInt(tvSerie.lastupdated) Or tvSerie.Airs_Time = "" Then
                             loadManager.saveSerie(tvSerie.idSerie, False, tvSerie)
                             frm_updatedSeries.lb_updatedSeries.Items.Add(tvSerie.SeriesName)
-                            lg = True
+                            anyUpdated = True
                         End If
                     End If
                 Next
@@ -262,7 +260,7 @@ Public Class frm_main
             loadManager.showError(ex.ToString, 2)
         End Try
 
-        If (loadManager.readLineTextFile(Application.StartupPath & "\data\soConfig.cfg", 5) = "True") And (lg) Then
+        If (loadManager.readLineTextFile(Application.StartupPath & "\data\soConfig.cfg", 5) = "True") And (anyUpdated) Then
             frm_updatedSeries.ShowDialog()
         End If
         loadManager.reloadArray()
@@ -468,15 +466,15 @@ Public Class frm_main
                     End If
 
                     If Not s.Airs_Time = "" Then lbl_AirTime.Text = s.Airs_Time Else lbl_AirTime.Text = "-"
-                    Dim antAn As String = "0"
+                    Dim lastSeason As String = "0"
 
                     ' A season is added each time the number differs from the previous episode's,
-                    ' so episodes must be grouped by season. antAn starts at "0", so leading
+                    ' so episodes must be grouped by season. lastSeason starts at "0", so leading
                     ' season "0" episodes add no entry.
                     For Each ep As Episode In s.Episodes
-                        If Not ep.SeasonNumber = antAn Then
+                        If Not ep.SeasonNumber = lastSeason Then
                             cb_season.Items.Add(ep.SeasonNumber)
-                            antAn = ep.SeasonNumber
+                            lastSeason = ep.SeasonNumber
                         End If
                     Next
                 End If
@@ -544,12 +542,12 @@ Public Class frm_main
 
 
                     For Each ep As Episode In s.Episodes
-                        Dim nml As New ListViewItem
+                        Dim lv_epItem As New ListViewItem
                         If ep.SeasonNumber = cb_season.Text Then
-                            nml.Text = ep.EpisodeNumber
-                            nml.SubItems.Add(ep.FirstAired)
-                            nml.SubItems.Add(ep.EpisodeName)
-                            lv_episodes.Items.Add(nml)
+                            lv_epItem.Text = ep.EpisodeNumber
+                            lv_epItem.SubItems.Add(ep.FirstAired)
+                            lv_epItem.SubItems.Add(ep.EpisodeName)
+                            lv_episodes.Items.Add(lv_epItem)
 
                             If Not ep.EpisodeNumber = "" Then
                                 If ep.viewed = True Then
@@ -614,17 +612,17 @@ Public Class frm_main
             Dim seleccionado As Integer = getLvIndex(lv_seriesName)
             ' if reloadingChecks = true when the itemi got checked then it is reloading tvshows listview so the episodes checked as "Watched" will be unmarked
             If Not seleccionado = -1 Then
-                ' nserie starts as an empty Serie, so the loop below changes nothing if no name
+                ' selectedSerie starts as an empty Serie, so the loop below changes nothing if no name
                 ' matches.
-                Dim nserie As New Serie
+                Dim selectedSerie As New Serie
                 For Each s As Serie In loadManager.seriesArray
                     ' SelectedItems(0) exists here because the index check above passed.
                     If s.SeriesName = lv_seriesName.SelectedItems.Item(0).Text Then
-                        nserie = s
+                        selectedSerie = s
                     End If
                 Next
 
-                For Each ep As Episode In nserie.Episodes
+                For Each ep As Episode In selectedSerie.Episodes
 
                     If ep.SeasonNumber = cb_season.Text Then
                         If Not ep.EpisodeNumber = "" Then
@@ -641,7 +639,7 @@ Public Class frm_main
                     End If
                 Next
                 ' The whole series is written on every single checkbox change.
-                loadManager.writeSerieToXml(nserie)
+                loadManager.writeSerieToXml(selectedSerie)
             End If
         End If
     End Sub
@@ -656,10 +654,10 @@ Public Class frm_main
         If Not seleccionado = -1 Then
             If Not lv_seriesName.Items(seleccionado).Text = "" Then
                 If Not cb_searchSub.SelectedIndex = -1 Then
-                    Dim s() As String = loadManager.readLineTextFile(Application.StartupPath & "\data\soConfig.cfg", 3).Split(";")
-                    Dim ss As String = s(cb_searchSub.SelectedIndex).Split("*")(1).Replace("$", lv_seriesName.Items(seleccionado).Text)
+                    Dim lines() As String = loadManager.readLineTextFile(Application.StartupPath & "\data\soConfig.cfg", 3).Split(";")
+                    Dim url As String = lines(cb_searchSub.SelectedIndex).Split("*")(1).Replace("$", lv_seriesName.Items(seleccionado).Text)
                     Try
-                        Process.Start(ss)
+                        Process.Start(url)
                     Catch ex As Exception
                         loadManager.showError(ex.ToString, 1)
                     End Try
@@ -903,7 +901,6 @@ Public Class frm_main
     Public Function getLvIndex(ByVal lv) As Integer
 
         Dim indice As Integer = -1
-        Dim lvV As New ListView
         If lv.SelectedItems.Count > 0 Then
             Return lv.selecteditems(0).index
         Else
@@ -923,9 +920,9 @@ Public Class frm_main
         Dim noData As String = Format(data, "yyyy/MM/dd")
         ' In Format, "/" becomes the current culture's date separator, so the text may hold "-",
         ' "/" or "." and all three are stripped before CInt.
-        If noData.Contains("-") Then noData = noData.ToString.Replace("-", "")
-        If noData.Contains("/") Then noData = noData.ToString.Replace("/", "")
-        If noData.Contains(".") Then noData = noData.ToString.Replace(".", "")
+        If noData.Contains("-") Then noData = noData.Replace("-", "")
+        If noData.Contains("/") Then noData = noData.Replace("/", "")
+        If noData.Contains(".") Then noData = noData.Replace(".", "")
         Return CInt(noData)
     End Function
 #End Region
@@ -1035,8 +1032,7 @@ Public Class frm_main
     ''' double-click or trayMenu0 brings it back.
     ''' </summary>
     Private Sub frm_main_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
-        Dim FROM1 As Form = DirectCast(sender, Form)
-        If FROM1.WindowState = FormWindowState.Minimized Then
+        If Me.WindowState = FormWindowState.Minimized Then
             Me.Visible = False
             Me.ShowInTaskbar = False
             tray_so.Visible = True
@@ -1112,24 +1108,24 @@ Public Class frm_main
                 ' comes about 58 minutes after start. After that the hour is checked on every tick
                 ' until it matches.
                 If notifyCount = 58 Then
-                    Dim v, z As String
+                    Dim midnightHour, airingToday As String
                     ' "%H" gives the hour 0–23 without a leading zero, so the configured hour must
                     ' be written the same way, e.g. "9", not "09".
-                    v = Format(Now, "%H")
+                    midnightHour = Format(Now, "%H")
                     ' At midnight a configured hour of "24" matches as well as "0".
-                    If v = "0" Then
-                        v = "24"
+                    If midnightHour = "0" Then
+                        midnightHour = "24"
                     Else
-                        v = ""
+                        midnightHour = ""
                     End If
 
-                    If (Format(Now, "%H").ToString = loadManager.readLineTextFile(Application.StartupPath & "\data\soConfig.cfg", 8).Split(";")(1).ToString) Or v = loadManager.readLineTextFile(Application.StartupPath & "\data\soConfig.cfg", 8).Split(";")(1).ToString Then
-                        z = ""
+                    If (Format(Now, "%H").ToString = loadManager.readLineTextFile(Application.StartupPath & "\data\soConfig.cfg", 8).Split(";")(1).ToString) Or midnightHour = loadManager.readLineTextFile(Application.StartupPath & "\data\soConfig.cfg", 8).Split(";")(1).ToString Then
+                        airingToday = ""
                         For Each s As Serie In loadManager.seriesArray
                             For Each ep As Episode In s.Episodes
                                 If Not ep.FirstAired = "" Then
                                     If (CInt(ep.FirstAired.Replace("-", "")) = replaceDate(Now)) Then
-                                        z = z & s.SeriesName & Environment.NewLine
+                                        airingToday = airingToday & s.SeriesName & Environment.NewLine
                                         ' Exit For names each series once, even when several of
                                         ' its episodes air today.
                                         Exit For
@@ -1137,11 +1133,11 @@ Public Class frm_main
                                 End If
                             Next
                         Next
-                        If Not z = "" Then
+                        If Not airingToday = "" Then
                             ' Timer ticks keep arriving while the modal MsgBox is open. notifying
                             ' keeps both timers from acting until it is closed.
                             notifying = True
-                            MsgBox(z, MsgBoxStyle.Information, loadManager.readLineTextFile(Application.StartupPath & "\data\lang\" & loadManager.readLineTextFile(Application.StartupPath & "\data\soConfig.cfg", 1) & ".txt", 61))
+                            MsgBox(airingToday, MsgBoxStyle.Information, loadManager.readLineTextFile(Application.StartupPath & "\data\lang\" & loadManager.readLineTextFile(Application.StartupPath & "\data\soConfig.cfg", 1) & ".txt", 61))
                             notifying = False
                         End If
 
@@ -1161,7 +1157,7 @@ Public Class frm_main
 
 #Region " Update [update Timer] "
     ' minutos vao assim 00(notifyCount=1) 01(notifyCount=2) 02(notifyCount=3) 03(notifyCount=4) 04(notifyCount=5) ... 58(notifyCount=59) '  59(notyfyCount=60) '
-    Dim notifyCount2 As Integer = 1
+    Dim updateCount As Integer = 1
     Dim lastUpdate As String = "0"
     Dim updating As Boolean = False
 
@@ -1173,18 +1169,18 @@ Public Class frm_main
                 ' lastUpdate holds the yyyyMMdd of the last scheduled update. Updates started from
                 ' pb_5 or at startup do not set it.
                 If t > CInt(lastUpdate) Then
-                    If notifyCount2 = 1 Then
+                    If updateCount = 1 Then
                         ' The configured hour must use the same unpadded "%H" form as the notify
                         ' setting.
                         If (Format(Now, "%H").ToString = loadManager.readLineTextFile(Application.StartupPath & "\data\soConfig.cfg", 7).Split(";")(1).ToString) Then
                             updating = True
                             updateSeries()
-                            notifyCount2 = 1
+                            updateCount = 1
                             lastUpdate = replaceDate(Now)
                             updating = False
                         End If
                     Else
-                        notifyCount2 = notifyCount2 + 1
+                        updateCount = updateCount + 1
                     End If
                 End If
             End If

@@ -4,13 +4,10 @@ Public Class frm_options
         cb_theme.Items.Clear()
         ' Each theme folder's own name is listed. For example, "...\data\themes\Dark" becomes "Dark".
         Dim files() As String = IO.Directory.GetDirectories(Application.StartupPath & "\data\themes\")
-        Dim i As Integer = 0
-        While i < files.Length
-            Dim item As String = files(i)
+        For Each item As String In files
             cb_theme.Items.Add(IO.Path.GetFileName(item))
-            i += 1
-        End While
-        cb_theme.SelectedItem = (loadManager.readLineTextFile(Application.StartupPath & "\data\soConfig.cfg", 2))
+        Next
+        cb_theme.SelectedItem = loadManager.readLineTextFile(Application.StartupPath & "\data\soConfig.cfg", 2)
         cb_language.Items.Clear()
         Dim di As New IO.DirectoryInfo(Application.StartupPath & "\data\lang\")
         Dim aryFi As IO.FileInfo() = di.GetFiles("*.txt")
@@ -20,7 +17,7 @@ Public Class frm_options
             ' "\data\lang\<name>.txt".
             cb_language.Items.Add(fi.Name.Replace(".txt", ""))
         Next fi
-        cb_language.SelectedItem = (loadManager.readLineTextFile(Application.StartupPath & "\data\soConfig.cfg", 1))
+        cb_language.SelectedItem = loadManager.readLineTextFile(Application.StartupPath & "\data\soConfig.cfg", 1)
         If loadManager.readLineTextFile(Application.StartupPath & "\data\soConfig.cfg", 6) = "True" Then
             ckB_updateOnStart.CheckState = CheckState.Checked
         End If
@@ -28,7 +25,7 @@ Public Class frm_options
         Dim updateHour As Integer
         ' The items are the strings "1" to "24", so the hour text from the config file matches an
         ' item by string equality.
-        For updateHour = 1 To 24 Step 1
+        For updateHour = 1 To 24
             cb_updateHours.Items.Add(updateHour.ToString)
         Next
         If loadManager.readLineTextFile(Application.StartupPath & "\data\soConfig.cfg", 7).Split(";")(0) = "True" Then
@@ -43,7 +40,7 @@ Public Class frm_options
         End If
         cb_notifyHours.Items.Clear()
         Dim notifyHour As Integer
-        For notifyHour = 1 To 24 Step 1
+        For notifyHour = 1 To 24
             cb_notifyHours.Items.Add(notifyHour.ToString)
         Next
         If loadManager.readLineTextFile(Application.StartupPath & "\data\soConfig.cfg", 8).Split(";")(0) = "True" Then
