@@ -583,10 +583,10 @@ Public Class frm_main
                     For Each ep As Episode In s.Episodes
                         If ep.SeasonNumber = cb_season.Text Then
                             If Not ep.EpisodeNumber = "" Then
-                                ' Same position rule as ItemCheck: selected row r shows the
-                                ' overview of episode r+1. With nothing selected getLvIndex gives
-                                ' -1, which matches no episode numbered 1 or above.
-                                If CDbl(ep.EpisodeNumber) = getLvIndex(lv_episodes) + 1 Then
+                                ' Same rule as ItemCheck: the selected row shows the overview of
+                                ' the episode whose number it shows. With nothing selected no
+                                ' episode matches.
+                                If getLvIndex(lv_episodes) <> -1 AndAlso ep.EpisodeNumber = lv_episodes.Items(getLvIndex(lv_episodes)).Text Then
                                     If Not ep.Overview = "" Then
                                         rtb_episodeOverview.AppendText(ep.Overview)
                                     Else

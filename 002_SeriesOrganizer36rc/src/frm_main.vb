@@ -562,9 +562,9 @@ Public Class frm_main
                 If episode.EpisodeNumber = "" Then
                     Continue For
                 End If
-                ' Same row-to-number pairing as in ItemCheck. With no row selected getLvIndex
-                ' gives -1, so the target is 0 and only an episode numbered 0 would match.
-                If CDbl(episode.EpisodeNumber) <> getLvIndex(lv_episodes) + 1 Then
+                ' Same row-to-number pairing as in ItemCheck: the selected row shows this
+                ' episode's number. With no row selected no episode matches.
+                If getLvIndex(lv_episodes) = -1 OrElse episode.EpisodeNumber <> lv_episodes.Items(getLvIndex(lv_episodes)).Text Then
                     Continue For
                 End If
                 If episode.Overview <> "" Then

@@ -67,6 +67,8 @@ Public Class SeriesTests
                     main.cb_season.SelectedIndex = 0
                     Gui.Press(main.pb_17)
                     main.lv_episodes.Items(1).Checked = False
+                    main.lv_episodes.Items(1).Selected = True
+                    Assert.Equal("About 4.5", main.rtb_episodeOverview.Text)
                     SelectRow(main.lv_seriesName, "Alpha")
                     main.cb_season.SelectedIndex = 0
                     main.lv_episodes.Items(1).Checked = True
