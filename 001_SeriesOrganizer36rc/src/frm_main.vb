@@ -612,8 +612,8 @@ Public Class frm_main
             Dim seleccionado As Integer = getLvIndex(lv_seriesName)
             ' if reloadingChecks = true when the itemi got checked then it is reloading tvshows listview so the episodes checked as "Watched" will be unmarked
             If Not seleccionado = -1 Then
-                ' selectedSerie starts as an empty Serie, so the loop below changes nothing if no name
-                ' matches.
+                ' selectedSerie starts as an empty Serie, so the loop below changes nothing if no
+                ' name matches.
                 Dim selectedSerie As New Serie
                 For Each s As Serie In loadManager.seriesArray
                     ' SelectedItems(0) exists here because the index check above passed.

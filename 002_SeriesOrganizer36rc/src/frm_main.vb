@@ -1057,15 +1057,15 @@ Public Class frm_main
             Exit Sub
         End If
         ' "%H" gives the hour 0–23 without a leading zero, e.g. "9", so the configured hour must
-        ' be written the same way. At midnight actualHour becomes "24", which lets a configured
+        ' be written the same way. At midnight midnightHour becomes "24", which lets a configured
         ' "24" match hour 0.
-        Dim actualHour As String = Format(Now, "%H")
-        If actualHour = "0" Then
-            actualHour = "24"
+        Dim midnightHour As String = Format(Now, "%H")
+        If midnightHour = "0" Then
+            midnightHour = "24"
         Else
-            actualHour = ""
+            midnightHour = ""
         End If
-        If Format(Now, "%H") <> configList(1) And actualHour <> configList(1) Then
+        If Format(Now, "%H") <> configList(1) And midnightHour <> configList(1) Then
             Exit Sub
         End If
         Dim airingToday As String = ""
